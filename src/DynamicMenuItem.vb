@@ -101,7 +101,7 @@ Public Class DynamicMenuItem
                         Try
                             Dim ff As Outlook.OlFolderDisplayMode = Outlook.OlFolderDisplayMode.olFolderDisplayNormal
                             myExplorer = mapiFolderToSearch.GetExplorer(ff)
-                            myExplorer.Activate()
+                            CType(myExplorer, Outlook._Explorer).Activate()
                         Catch olkEx As Exception
                             MsgBox(olkEx.Message)
                         End Try

@@ -191,6 +191,37 @@ Module GetCommAddinsOSList
 
     End Function
 
+    ' ==== Get the values (name, data) of a key.
+    Public Function GetKeyInfo_Modified(hKey As Integer, strSubKey As String, ByRef arrValues(,) As String) As Boolean
+
+        ' Fills arrValues with the value names in row 0 and their data in row 1, under HKLM for
+        ' HKEY_LOCAL_MACHINE, else under HKCU. False when the key cannot be read.
+        Try
+            Dim objKey As Microsoft.Win32.RegistryKey
+            If hKey = HKEY_LOCAL_MACHINE Then
+                objKey = Registry.LocalMachine.OpenSubKey(strSubKey, False)
+            Else
+                objKey = Registry.CurrentUser.OpenSubKey(strSubKey, False)
+            End If
+
+            Dim valueNames = objKey.GetValueNames()
+            ReDim arrValues(1, Math.Max(UBound(valueNames), 0))
+            For i As Integer = 0 To UBound(valueNames)
+                arrValues(0, i) = valueNames(i)
+                arrValues(1, i) = CStr(objKey.GetValue(valueNames(i)))
+            Next
+
+            objKey.Close()
+            Return True
+
+        Catch ex As Exception
+
+            Return False
+
+        End Try
+
+    End Function
+
 
     ' ==== Given a main key and a subkey of the main,
     ' ==== it opens the subkey and adds its simple name,
@@ -435,6 +466,8 @@ out:
         Dim currentUser As Boolean = False
         Dim tempKeyString As String = ""
 
+        On Error GoTo out
+
         ' ==== Get the list of addins from the registry
         currentUserKeys = DoEnumSubKeys("Software\Microsoft\Office\Outlook\Addins", False)
         localMachineKeys = DoEnumSubKeys("SOFTWARE\Microsoft\Office\Outlook\Addins", True)
@@ -615,7 +648,11 @@ ErrHandler:
 
         ' GetNativeSystemInfo reports the machine's architecture even when this process runs as
         ' 32-bit under WOW64, so 64-bit Windows still reads as 64-bit.
-        GetNativeSystemInfo(si)
+        Try
+            GetNativeSystemInfo(si)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException Or TypeOf ex Is EntryPointNotFoundException
+            Return Environment.Is64BitOperatingSystem
+        End Try
 
         ' Only AMD64 and IA64 count as 64-bit. Intel, unknown and any other value give False.
         If (si.wProcessorArchitecture = PROCESSOR_ARCHITECTURE_AMD64 Or _

@@ -11,6 +11,11 @@ Class ImageConverter
     End Sub
 
     Public Shared Function Convert(ByVal image As Image) As stdole.IPictureDisp
-        Return CType(System.Windows.Forms.AxHost.GetIPictureDispFromPicture(image), stdole.IPictureDisp)
+        Try
+            Return CType(System.Windows.Forms.AxHost.GetIPictureDispFromPicture(image), stdole.IPictureDisp)
+        Catch ex As NotImplementedException
+            ' No COM picture support on this platform: the caller goes on without the image.
+            Return Nothing
+        End Try
     End Function
 End Class

@@ -41,8 +41,12 @@ Module basHardDriveInfo
         Dim mStr As New System.Text.StringBuilder(MAX_PATH)
 
         ' SHGFP_TYPE_CURRENT asks for the folder's current location rather than its default one.
-        lResult = SHGetFolderPath(IntPtr.Zero, CSIDL_WINDOWS, _
-            IntPtr.Zero, SHGFP_TYPE_CURRENT, mStr)
+        Try
+            lResult = SHGetFolderPath(IntPtr.Zero, CSIDL_WINDOWS, _
+                IntPtr.Zero, SHGFP_TYPE_CURRENT, mStr)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException Or TypeOf ex Is EntryPointNotFoundException
+            Return Environment.GetFolderPath(Environment.SpecialFolder.Windows)
+        End Try
 
         Select Case lResult
             Case S_OK

@@ -58,4 +58,23 @@ InitializeSetup_Error:
         End Select
         Resume Exit_InitializeSetup
     End Sub
+
+    ''' <summary>
+    ''' Fills arrKey with the value names (row 0) and values (row 1) of HKLM\sKeyName, PreSetupID
+    ''' included, so the copy is made once per setup.
+    ''' </summary>
+    Sub OutputRegKey(ByRef arrKey(,) As String)
+        Dim objKey As Microsoft.Win32.RegistryKey
+        Dim arrNames() As String
+        Dim i As Integer
+
+        objKey = My.Computer.Registry.LocalMachine.OpenSubKey(sKeyName, False)
+        arrNames = objKey.GetValueNames()
+        ReDim arrKey(1, Math.Max(UBound(arrNames), 0))
+        For i = 0 To UBound(arrNames)
+            arrKey(0, i) = arrNames(i)
+            arrKey(1, i) = CStr(objKey.GetValue(arrNames(i)))
+        Next
+        objKey.Close()
+    End Sub
 End Module

@@ -202,7 +202,6 @@ Module basRibbon
 
         Dim sb As StringBuilder = New StringBuilder
         Dim intCount As Integer = 0
-        Dim objTag As clsCategory
         Dim strMenuItemRecent As String = ""
 
         Try
@@ -238,7 +237,6 @@ Module basRibbon
 
         Dim sb As StringBuilder = New StringBuilder
         Dim intCount As Integer = 0
-        Dim objTag As clsCategory
         Dim strMenuItemRecent As String = ""
 
         Try
@@ -272,7 +270,6 @@ Module basRibbon
 
         Dim sb As StringBuilder = New StringBuilder
         Dim intCount As Integer = 0
-        Dim objTag As clsCategory
         Dim strMenuItemRecent As String = ""
 
         ' The prefix keeps these ids unique when the menu is placed more than once in the same

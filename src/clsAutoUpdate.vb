@@ -112,7 +112,7 @@ Public Class clsAutoUpdate
         Dim strAppVersionlist() As String
         Dim strversionmsg As String
 
-        strParam = "http://www.solrotro.com/services/uploadversion.asp?program=" & strAppTitle & "&version=" & strAppVersion
+        strParam = GetSetting(gAppName, gSectionName, "UpdateServer", "http://www.solrotro.com") & "/services/uploadversion.asp?program=" & strAppTitle & "&version=" & strAppVersion
         strXmlData = ""
         strXmlData = zOpenURL(strParam)
         If strXmlData = "" Then

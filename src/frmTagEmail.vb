@@ -250,7 +250,7 @@ Public Class frmTagEmail
 
                     TagAndFile(CategoriesString, MailItm, True, Nothing)
 
-                    SuggestionUpdate(MailItm.Categories, "OTHER", "", "", mMailItem)
+                    SuggestionUpdate(MailItm.Categories, "OTHER", "", "", MailItm)
 
                 End If
 
@@ -349,7 +349,7 @@ Public Class frmTagEmail
                                     End Try
 
 
-                                    SuggestionUpdate(MailItm.Categories, FolderTypeGet(cboFolder), mFolderID, mArchiveStoreID, mMailItem)
+                                    SuggestionUpdate(MailItm.Categories, FolderTypeGet(cboFolder), mFolderID, mArchiveStoreID, MailItm)
 
                                 End If
                             Catch ex As Exception

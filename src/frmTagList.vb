@@ -65,7 +65,8 @@ Public Class frmTagList
         ' different row.
         strMasterCategory = dgTags.Rows(e.RowIndex).Cells(0).Value.ToString()
 
-        dgTags.Rows.RemoveAt(e.RowIndex)
+        ' Deleted through the bound row: Mono's Rows.RemoveAt leaves the data row in the table.
+        CType(dgTags.Rows(e.RowIndex).DataBoundItem, DataRowView).Delete()
 
         ' Saved before Outlook is touched, so if the category removal fails the tag is still gone
         ' from the list.

@@ -57,7 +57,16 @@ Module modWebTalk
         System.Windows.Forms.Application.DoEvents()
 
         ' Here Open the Internet connection
-        hOpen = InternetOpen(scUserAgent, INTERNET_OPEN_TYPE_PRECONFIG, Nothing, Nothing, 0)
+        Try
+            hOpen = InternetOpen(scUserAgent, INTERNET_OPEN_TYPE_PRECONFIG, Nothing, Nothing, 0)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException Or TypeOf ex Is EntryPointNotFoundException
+            ' No wininet (not Windows): the framework fetches the same page; unreachable gives "".
+            Try
+                Return New System.Net.WebClient().DownloadString(sUrl)
+            Catch exWeb As System.Net.WebException
+                Return ""
+            End Try
+        End Try
         System.Windows.Forms.Application.DoEvents()
 
         'Open the URL and get a handle

@@ -1,0 +1,81 @@
+Imports Microsoft.Office.Interop
+Imports Office = Microsoft.Office.Core
+Imports EmailTags
+
+''' <summary>
+''' Start-up (J0), the ribbon XML a host reads, and the Outlook 2007 toolbar path.
+''' </summary>
+Public Class ConnectTests
+
+    <Fact>
+    Public Sub StartUpCreatesTheSettingsMails()
+        Ui.Reset()
+        TestHost.Start()
+        Try
+            Dim items = CreateProgSettingsFolder().Items
+            Dim subjects As New List(Of String)
+            For i As Integer = 1 To items.Count
+                subjects.Add(items(i).Subject)
+            Next
+            Assert.Equal({"ArchiveFolders", "Suggestions", "Tags"}, subjects.OrderBy(Function(s) s).ToArray())
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OutlookBelow2007IsRefused()
+        Ui.Reset()
+        Dim objApp As New Outlook.Application("11.0.0.8000")
+        Dim addin As New Connect
+        addin.OnConnection(objApp, Extensibility.ext_ConnectMode.ext_cm_Startup, New Office.COMAddIn("EmailTags.Connect"), Nothing)
+        Assert.True(Ui.Said("EmailTags currently supports Outlook 2007 and later only."))
+        Assert.ThrowsAny(Of Exception)(Function() objApp.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox).Parent.Folders.Item("EmailTags Settings"))
+    End Sub
+
+    <Fact>
+    Public Sub EveryRibbonCallbackExistsOnConnect()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            For Each strRibbon In {"Microsoft.Outlook.Explorer", "Microsoft.Outlook.Mail.Read", "Microsoft.Outlook.Mail.Compose"}
+                Dim doc = XDocument.Parse(addin.GetCustomUI(strRibbon))
+                Dim callbacks = doc.Descendants().Attributes().Where(Function(a) a.Name.LocalName.StartsWith("on") OrElse a.Name.LocalName.StartsWith("get"))
+                Assert.NotEmpty(callbacks)
+                For Each a In callbacks
+                    Assert.True(GetType(Connect).GetMethod(a.Value) IsNot Nothing, strRibbon & ": " & a.Value)
+                Next
+            Next
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Outlook2007ToolbarTagsAndOpensSettings()
+        Ui.Reset()
+        TestHost.Start("12.0.0.6423")
+        Try
+            Dim objExpl = TestHost.App.ActiveExplorer()
+            Dim m = TestHost.Receive("Toolbar", "ann@example.com")
+            objExpl.SelectItems(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Bar"
+                                          f.cmdTag.PerformClick()
+                                      End Sub)
+            DirectCast(objExpl.CommandBars("EmailTags for Outlook").Controls("Tag It!"), Office.CommandBarButton).Execute()
+            Assert.Equal("Bar", m.Categories)
+
+            Dim blnOpened As Boolean
+            Ui.Answer(Of frmSettings)(Sub(f)
+                                          blnOpened = True
+                                          f.Close()
+                                      End Sub)
+            Dim popET = DirectCast(DirectCast(objExpl.CommandBars("Menu Bar").Controls("&Tools"), Office.CommandBarPopup).Controls("Veldebex"), Office.CommandBarPopup).Controls(g_AppTitle)
+            DirectCast(DirectCast(popET, Office.CommandBarPopup).Controls("Settings..."), Office.CommandBarButton).Execute()
+            Assert.True(blnOpened)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,216 @@
+Imports Microsoft.Office.Interop
+Imports EmailTags
+
+''' <summary>
+''' Tagging and filing (J1-J5) through the add-in's ribbon callbacks and frmTagEmail's own buttons.
+''' </summary>
+Public Class TaggingTests
+
+    ' A folder under the default store's root, saved as a bucket.
+    Private Function AddBucket(ByVal strName As String) As Outlook.MAPIFolder
+        Dim objFolder As Outlook.MAPIFolder = TestHost.App.Session.Folders.Item(1).Folders.Add(strName)
+        With g_clsArchiveFolders
+            .Add()
+            .FolderID = objFolder.EntryID
+            .StoreID = objFolder.StoreID
+            .Name = strName
+            .Path = objFolder.FolderPath
+            .Upate()
+        End With
+        Return objFolder
+    End Function
+
+    Private Sub ChooseBucket(ByVal f As frmTagEmail, ByVal strName As String)
+        f.cboFolder.SelectedIndex = f.cboFolder.FindStringExact(strName)
+    End Sub
+
+    <Fact>
+    Public Sub TagTwoSelectedMails()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim m1 = TestHost.Receive("One", "ann@example.com")
+            Dim m2 = TestHost.Receive("Two", "bob@example.com")
+            TestHost.App.ActiveExplorer.SelectItems(m1, m2)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Work,Home"
+                                          f.cmdTag.PerformClick()
+                                      End Sub)
+
+            addin.cmdEmailTagsExplorer_Click(TestHost.Control("cmdEmailTags"))
+
+            Assert.Equal("Work,Home", m1.Categories)
+            Assert.Equal("Work,Home", m2.Categories)
+            Assert.Equal(2, g_clsTags.DataTable.Select("strTag IN ('Work','Home')").Length)
+            ' Each mail's sender gets the suggestion, not only the first selected one's.
+            Assert.True(g_clsSuggestions.Find("bob@example.com"))
+            Assert.True(g_clsSuggestions.Find("ann@example.com"))
+            Assert.Equal("Work,Home", g_clsSuggestions.Categories)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TagAndFileMovesIntoBucketAndMarksRead()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim bucket = AddBucket("Projects")
+            Dim m = TestHost.Receive("Plan", "ann@example.com")
+            TestHost.App.ActiveExplorer.SelectItems(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Plans"
+                                          ChooseBucket(f, "Projects")
+                                          f.chkMarkRead.Checked = True
+                                          f.cmdArchive.PerformClick()
+                                      End Sub)
+
+            addin.cmdEmailTagsExplorer_Click(TestHost.Control("cmdEmailTags"))
+
+            Assert.Same(bucket, m.Parent)
+            Assert.Equal("Plans", m.Categories)
+            Assert.False(m.UnRead)
+            Assert.True(g_clsSuggestions.Find("ann@example.com"))
+            Assert.Equal(bucket.EntryID, g_clsSuggestions.FolderID)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TagAndFileIntoBucketWhoseFolderIsGone()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            With g_clsArchiveFolders
+                .Add()
+                .FolderID = "00000000DEADFOLDER"
+                .StoreID = TestHost.App.Session.Folders.Item(1).StoreID
+                .Name = "Old"
+                .Path = "\\Personal Folders\Old"
+                .Upate()
+            End With
+            Dim m = TestHost.Receive("Plan", "ann@example.com")
+            TestHost.App.ActiveExplorer.SelectItems(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Plans"
+                                          ChooseBucket(f, "Old")
+                                          f.cmdArchive.PerformClick()
+                                          f.cmdClose.PerformClick()
+                                      End Sub)
+
+            addin.cmdEmailTagsExplorer_Click(TestHost.Control("cmdEmailTags"))
+
+            Assert.True(Ui.Said("the chosen folder could not be found"))
+            Assert.Equal("Inbox", m.Parent.Name)
+            Assert.Equal("", m.Categories)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OneClickSuggestionIsAppliedWithItsFolder()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim bucket = AddBucket("Clients")
+            With g_clsSuggestions
+                .Add()
+                .EmailAddress = "ann@example.com"
+                .Categories = "Client"
+                .FolderType = "Clients"
+                .FolderID = bucket.EntryID
+                .StoreID = bucket.StoreID
+                .Upate()
+            End With
+            Dim m = TestHost.Receive("Order", "ann@example.com")
+            TestHost.App.ActiveExplorer.SelectItems(m)
+            Dim ctl = TestHost.Control("H0cmdEmailTagOneClickSplit", "0")
+
+            Assert.Equal("Client", addin.cmdEmailTagOneClickExplorer_Label(ctl))
+            addin.cmdEmailTagOneClickExplorer_Click(ctl)
+
+            Assert.Equal("Client", m.Categories)
+            Assert.Same(bucket, m.Parent)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' Send & Tag: the dialog stores ETSendnTag on the mail; once the mail lands in Sent Items the
+    ' stored actions are read back, cleared, and the mail is tagged and filed.
+    <Fact>
+    Public Sub SendAndFileFilesTheSentMail()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim bucket = AddBucket("Outgoing")
+            Dim m As Outlook.MailItem = TestHost.App.CreateItem(Outlook.OlItemType.olMailItem)
+            m.To = "bob@example.com"
+            TestHost.App.OpenItem(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Quote"
+                                          ChooseBucket(f, "Outgoing")
+                                          f.chkCopy.Checked = False
+                                          f.cmdSendTag.PerformClick()
+                                      End Sub)
+
+            addin.cmdETComposeSendnTag_Click(TestHost.Control("cmdETComposeSendnTag"))
+
+            Assert.True(m.Sent)
+            Assert.Same(bucket, m.Parent)
+            Assert.Equal("Quote", m.Categories)
+            Assert.Null(m.UserProperties.Find("ETSendnTag"))
+            Assert.True(g_clsSuggestions.Find("bob@example.com"))
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' A reply sent through the send prompt files its original into the same bucket.
+    <Fact>
+    Public Sub ReplyFilesItsOriginal()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim bucket = AddBucket("Support")
+            Dim orig = TestHost.Receive("Help", "ann@example.com")
+            TestHost.App.ActiveExplorer.SelectItems(orig)
+            Dim reply = orig.ReplyTo(False)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Case1"
+                                          ChooseBucket(f, "Support")
+                                          f.chkFileOriginalReplies.Checked = True
+                                          f.cmdSendTag.PerformClick()
+                                      End Sub)
+
+            reply.Send()
+
+            Assert.Same(bucket, reply.Parent)
+            Assert.Same(bucket, orig.Parent)
+            Assert.Equal("Case1", orig.Categories)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SendAndTagWithoutRecipientsSaysSo()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim m As Outlook.MailItem = TestHost.App.CreateItem(Outlook.OlItemType.olMailItem)
+            TestHost.App.OpenItem(m)
+
+            addin.cmdETComposeSendnTag_Click(TestHost.Control("cmdETComposeSendnTag"))
+
+            Assert.True(Ui.Said("Please enter a recipient first."))
+            Assert.False(m.Sent)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+End Class
