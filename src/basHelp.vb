@@ -13,7 +13,12 @@ Module basHelp
         Try
             Process.Start(strURL)
         Catch ex As Exception
-            logLineAdd("basHelp.OpenURL: " & ex.Message, 10000)
+            Try
+                ' Mono finds no opener for a plain address or file; xdg-open is the system's one.
+                Process.Start("xdg-open", """" & strURL & """")
+            Catch ex2 As Exception
+                logLineAdd("basHelp.OpenURL: " & ex2.Message, 10000)
+            End Try
         End Try
     End Sub
 
@@ -30,7 +35,7 @@ Module basHelp
             If strTopic <> "" And Environment.OSVersion.Platform <> PlatformID.Unix Then
                 Process.Start("hh.exe", """ms-its:" & strFile & "::/" & strTopic & """")
             Else
-                Process.Start(strFile)
+                OpenURL(strFile)
             End If
         Catch ex As Exception
             logLineAdd("basHelp.ShowHelp: " & ex.Message, 10000)

@@ -78,4 +78,29 @@ Public Class ConnectTests
             TestHost.StopAddin()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub BuyAndHelpOpenWithTheSystemOpener()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Dim strLog = IO.Path.GetTempFileName()
+        Dim strBrowser = strLog & ".sh"
+        IO.File.WriteAllText(strBrowser, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & strLog & vbLf)
+        Process.Start("chmod", "+x " & strBrowser).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", strBrowser)
+        Try
+            addin.cmdBuyEmailTagsRibbon_Click(TestHost.Control("cmdBuyEmailTags"))
+            addin.cmdETHelpRibbon_Click(TestHost.Control("cmdETHelp"))
+            For i As Integer = 1 To 50
+                If IO.File.ReadAllLines(strLog).Length >= 2 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Dim opened = IO.File.ReadAllLines(strLog)
+            Assert.Contains("http://www.orders.example/sr/et1/order.asp", opened)
+            Assert.Contains(opened, Function(l) l.EndsWith("EmailTags.chm"))
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", Nothing)
+            TestHost.StopAddin()
+        End Try
+    End Sub
 End Class
