@@ -294,6 +294,13 @@ Public Class Connect
                 g_clsRecentTags = New clsRecentTags
                 g_clsRecentTags.Load()
 
+                ' Loaded before the explorers are wrapped: the Outlook 2007 toolbar reads both.
+                g_clsSuggestions = New clsSuggest
+                g_clsSuggestions.Load()
+
+                g_clsArchiveFolders = New clsArchiveFolder
+                g_clsArchiveFolders.Load()
+
                 InitHandler()
 
                 ' m_blnInit is True only after InitHandler succeeded. Existing explorers are
@@ -316,12 +323,6 @@ Public Class Connect
                 ' the first message that arrives. Example: connecting at 09:00 stores 08:01; 08:01
                 ' plus 30 minutes is 08:31, already past, so the first new mail shows the balloon.
                 gReminderLastShown = DateAdd(DateInterval.Minute, -59, Now)
-
-                g_clsSuggestions = New clsSuggest
-                g_clsSuggestions.Load()
-
-                g_clsArchiveFolders = New clsArchiveFolder
-                g_clsArchiveFolders.Load()
 
                 CreateDefaultPST(False, False)
 

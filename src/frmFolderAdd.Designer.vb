@@ -198,7 +198,7 @@ Partial Class frmFolderAdd
         Me.AcceptButton = Me.cmdOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        Me.AutoSize = True
+        Me.AutoSize = False
         Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(478, 238)
         Me.ControlBox = False

@@ -75,6 +75,9 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class NavigationFolders
         Friend ReadOnly List As New List(Of NavigationFolder)
 
+        ' Stand-in only: a folder was added (the explorer windows show the Favorites).
+        Friend Event Changed()
+
         Friend Sub New()
         End Sub
 
@@ -93,6 +96,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Public Function Add(Folder As MAPIFolder) As NavigationFolder
             Dim n As New NavigationFolder(Folder)
             List.Add(n)
+            RaiseEvent Changed()
             Return n
         End Function
     End Class

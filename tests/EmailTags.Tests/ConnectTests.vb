@@ -56,6 +56,7 @@ Public Class ConnectTests
         Ui.Reset()
         TestHost.Start("12.0.0.6423")
         Try
+            Assert.Empty(Ui.Messages)
             Dim objExpl = TestHost.App.ActiveExplorer()
             Dim m = TestHost.Receive("Toolbar", "ann@example.com")
             objExpl.SelectItems(m)

@@ -7,20 +7,6 @@ Imports EmailTags
 ''' </summary>
 Public Class SearchTagListTests
 
-    Private Function AddBucket(ByVal strName As String, Optional ByVal intDefaultFor As Integer = 0) As Outlook.MAPIFolder
-        Dim objFolder As Outlook.MAPIFolder = TestHost.App.Session.Folders.Item(1).Folders.Add(strName)
-        With g_clsArchiveFolders
-            .Add()
-            .FolderID = objFolder.EntryID
-            .StoreID = objFolder.StoreID
-            .Name = strName
-            .Path = objFolder.FolderPath
-            .DefaultFolderFor = intDefaultFor
-            .Upate()
-        End With
-        Return objFolder
-    End Function
-
     ' The tags as saved in the Tags settings mail.
     Private Function SavedTags() As String()
         Dim t As New clsTags

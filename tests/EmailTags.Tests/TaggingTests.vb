@@ -6,20 +6,6 @@ Imports EmailTags
 ''' </summary>
 Public Class TaggingTests
 
-    ' A folder under the default store's root, saved as a bucket.
-    Private Function AddBucket(ByVal strName As String) As Outlook.MAPIFolder
-        Dim objFolder As Outlook.MAPIFolder = TestHost.App.Session.Folders.Item(1).Folders.Add(strName)
-        With g_clsArchiveFolders
-            .Add()
-            .FolderID = objFolder.EntryID
-            .StoreID = objFolder.StoreID
-            .Name = strName
-            .Path = objFolder.FolderPath
-            .Upate()
-        End With
-        Return objFolder
-    End Function
-
     Private Sub ChooseBucket(ByVal f As frmTagEmail, ByVal strName As String)
         f.cboFolder.SelectedIndex = f.cboFolder.FindStringExact(strName)
     End Sub

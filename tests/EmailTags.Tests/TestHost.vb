@@ -32,6 +32,21 @@ Public Module TestHost
         Return App.NewMail(subject, "", fromAddress)
     End Function
 
+    ''' <summary>A folder under the default store's root, saved as a bucket.</summary>
+    Public Function AddBucket(ByVal strName As String, Optional ByVal intDefaultFor As Integer = 0) As Outlook.MAPIFolder
+        Dim objFolder As Outlook.MAPIFolder = App.Session.Folders.Item(1).Folders.Add(strName)
+        With EmailTags.g_clsArchiveFolders
+            .Add()
+            .FolderID = objFolder.EntryID
+            .StoreID = objFolder.StoreID
+            .Name = strName
+            .Path = objFolder.FolderPath
+            .DefaultFolderFor = intDefaultFor
+            .Upate()
+        End With
+        Return objFolder
+    End Function
+
     Public Function Control(ByVal id As String, Optional ByVal tag As String = "", Optional ByVal context As Object = Nothing) As Office.IRibbonControl
         Return New Office.RibbonControl(id, tag, If(context, App.ActiveExplorer()))
     End Function
