@@ -9,7 +9,7 @@ Module basAutoUpdate
     ''' <summary>
     ''' Shows frmCheckingUpdatesTimer while objAutoUpdate asks the update server, starting the
     ''' 60-second timer meanwhile; then opens frmDownload for a newer version, or says that this
-    ''' copy is up to date or that the server could not be reached. frm closes afterwards.
+    ''' copy has no free update or that the server could not be reached. frm closes afterwards.
     ''' </summary>
     Public Sub checkUpdate(ByVal tmr As Timer, ByVal frm As frmCheckUpdate)
         Dim strVersion As String
@@ -27,7 +27,7 @@ Module basAutoUpdate
         If strVersion = "NoNetConnection" Then
             MsgBox("The update server could not be reached. Please check your Internet connection and try again later.", MsgBoxStyle.Exclamation, g_AppTitle)
         ElseIf strVersion = "" Then
-            MsgBox("You have the latest version of " & g_AppTitle & ".", MsgBoxStyle.Information, g_AppTitle)
+            MsgBox("There is no free update for this version of " & g_AppTitle & ".", MsgBoxStyle.Information, g_AppTitle)
         Else
             frmDownload = New frmDownload
             frmDownload.strVersion = strVersion

@@ -137,7 +137,7 @@ Public Class frmAbout
     End Sub
 
     Private Sub lblHomePage_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblHomePage.LinkClicked
-        System.Diagnostics.Process.Start("http://www.vendor.example/sr/et1/home.asp")
+        OpenURL("http://www.vendor.example/sr/et1/home.asp")
     End Sub
 
     Public Sub New()

@@ -11,7 +11,7 @@ Public Class frmCreateDefaultArchive
         ' shorter height shows one page at a time, switched by Visible.
         Panel1.Top = 0
         Panel2.Top = 0
-        Me.Height = 323
+        Me.ClientSize = New Size(Me.ClientSize.Width, Panel1.Height)
     End Sub
     Private Sub cmdPreviousScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreviousScreen.Click
         Panel1.Visible = True
@@ -34,6 +34,8 @@ Public Class frmCreateDefaultArchive
             basRegistryKeysEN.StartUpDoNotShowSet(True)
         End If
         Dim frm As New frmSettings
+        frm.cmdShowTour.Visible = False
+        frm.tbCtlSettings.SelectedIndex = 1
         frm.ShowDialog()
     End Sub
 End Class

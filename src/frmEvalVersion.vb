@@ -12,7 +12,7 @@ Public Class frmEvalVersion
 
     Private Sub cmdOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOrder.Click
 
-        Process.Start("http://www.veldebexapps.com/sr/et1/order.asp")
+        OpenURL("http://www.veldebexapps.com/sr/et1/order.asp")
 
     End Sub
 

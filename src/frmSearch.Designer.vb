@@ -177,6 +177,7 @@ Partial Class frmSearch
         '
         'lnklblShowAll
         '
+        Me.lnklblShowAll.AutoSize = True
         Me.lnklblShowAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lnklblShowAll.BackColor = System.Drawing.Color.Transparent
         Me.lnklblShowAll.Location = New System.Drawing.Point(327, 81)

@@ -280,6 +280,7 @@ Partial Class frmTagEmail
         '
         'lnklblShowAll
         '
+        Me.lnklblShowAll.AutoSize = True
         Me.lnklblShowAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lnklblShowAll.BackColor = System.Drawing.Color.Transparent
         Me.lnklblShowAll.Location = New System.Drawing.Point(323, 82)

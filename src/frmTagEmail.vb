@@ -368,10 +368,10 @@ Public Class frmTagEmail
                         If chkMarkRead.Checked Then
                             mMailItem.UnRead = False
                         End If
-                        ' In the single-item case nothing is filed yet. The form is only hidden,
+                        ' In the single-item case nothing is filed yet. The dialog ends with OK,
                         ' and blnInsptTagnFile with oInsptArchiveFolder keep the choice for
                         ' TagnFileOnInspector.
-                        Me.Hide()
+                        Me.DialogResult = Windows.Forms.DialogResult.OK
                         blnInsptTagnFile = True
                         oInsptArchiveFolder = myTargetFolder
 

@@ -108,6 +108,8 @@ Namespace Microsoft.Office.Interop.Outlook
                 If i.CurrentItem Is Item Then ActivateInspector(i) : Return i
             Next
             Dim insp As New Inspector(Me, Item)
+            ' As in Outlook, the new inspector is already the active one when its window and ribbon are built.
+            mInspOrder.Add(insp)
             _Inspectors.AddNew(insp)
             ActivateInspector(insp)
             Return insp

@@ -1,10 +1,10 @@
-' Stand-in for Outlook's folder chooser (part of the stand-in Outlook, for the EmailTags add-in): once the windows are
-' enabled, NameSpace.PickFolder shows it; OK returns the chosen folder, Cancel Nothing.
+' Stand-in for Outlook's folder chooser (part of the stand-in Outlook, for the EmailTags add-in): once the host sets
+' NameSpace.PickFolderHook to Pick, NameSpace.PickFolder shows it; OK returns the chosen folder, Cancel Nothing.
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Namespace OutlookStandIn
 
-    Friend Class FolderPicker
+    Public Class FolderPicker
         Inherits Form
         Private ReadOnly tree As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
         Private mChosen As Outlook.MAPIFolder
@@ -29,7 +29,7 @@ Namespace OutlookStandIn
                                          End Sub
         End Sub
 
-        Friend Shared Function Pick(ns As Outlook.NameSpace) As Outlook.MAPIFolder
+        Public Shared Function Pick(ns As Outlook.NameSpace) As Outlook.MAPIFolder
             Using f As New FolderPicker(ns)
                 If f.ShowDialog() <> DialogResult.OK Then Return Nothing
                 Return f.mChosen

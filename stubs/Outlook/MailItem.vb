@@ -10,7 +10,7 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Public Property Subject As String = ""
         Public Property Body As String = ""
-        Public Property HTMLBody As String = ""
+        Private mHTMLBody As String = ""
         Public Property BodyFormat As OlBodyFormat = OlBodyFormat.olFormatPlain
         Public Property UnRead As Boolean
         ' The comma-separated category list, e.g. "Work, Home".
@@ -30,6 +30,20 @@ Namespace Microsoft.Office.Interop.Outlook
         Friend Sub New(app As Application)
             mApp = app
         End Sub
+
+        ' Like Outlook, setting the HTML body fills the plain Body from it: the text without the tags, a line per break,
+        ' paragraph or table row, a space after each cell.
+        Public Property HTMLBody As String
+            Get
+                Return mHTMLBody
+            End Get
+            Set(value As String)
+                mHTMLBody = value
+                Dim strText As String = Text.RegularExpressions.Regex.Replace(value, "<(br|/p|/tr)\b[^>]*>", vbCrLf, Text.RegularExpressions.RegexOptions.IgnoreCase)
+                strText = Text.RegularExpressions.Regex.Replace(strText, "</t[dh]>", " ", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                Body = Net.WebUtility.HtmlDecode(Text.RegularExpressions.Regex.Replace(strText, "<[^>]*>", "")).Trim()
+            End Set
+        End Property
 
         Public ReadOnly Property [Class] As OlObjectClass
             Get

@@ -18,12 +18,11 @@ Namespace OutlookStandIn
         End Sub
 
         ' Opens a window for each explorer and inspector of App and for each one added later. The ribbons come from the
-        ' add-in that AddIn exposes (COMAddIn.Object, set in OnConnection); PickFolder shows a folder chooser. When the
-        ' last explorer window closes, the message loop ends (Application.ExitThread).
+        ' add-in that AddIn exposes (COMAddIn.Object, set in OnConnection). When the last
+        ' explorer window closes, the message loop ends (Application.ExitThread).
         Public Shared Sub Enable(App As Outlook.Application, AddIn As Core.COMAddIn)
             mApp = App
             mAddIn = AddIn?.Object
-            Outlook.NameSpace.PickFolderHook = AddressOf FolderPicker.Pick
             AddHandler App.Explorers.NewExplorer, AddressOf ShowExplorer
             AddHandler App.Inspectors.NewInspector, AddressOf ShowInspector
             For i As Integer = 1 To App.Explorers.Count

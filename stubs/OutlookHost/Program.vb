@@ -20,6 +20,8 @@ Module Program
         Dim olApp As New Outlook.Application(strVersion)
         MailboxLoad(olApp, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample-mailbox.txt"))
 
+        ' The folder chooser works from the start: the first start's tour runs inside OnConnection.
+        Outlook.NameSpace.PickFolderHook = AddressOf OutlookStandIn.FolderPicker.Pick
         Dim addIn As New Office.COMAddIn("EmailTags.Connect")
         Dim connect As Extensibility.IDTExtensibility2 = CreateObject(addIn.ProgId)
         connect.OnConnection(olApp, Extensibility.ext_ConnectMode.ext_cm_Startup, addIn, Nothing)

@@ -80,27 +80,43 @@ Public Class ConnectTests
         End Try
     End Sub
 
+    ' Buy, Help, the trial screen's Order Online and About's home-page link hand their address to the system opener
+    ' (a recording xdg-open put first on PATH), and the program goes on.
     <Fact>
-    Public Sub BuyAndHelpOpenWithTheSystemOpener()
+    Public Sub BuyHelpOrderAndHomePageOpenWithTheSystemOpener()
         Ui.Reset()
+        Dim strDir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Dim strLog = IO.Path.Combine(strDir, "opened.txt")
+        IO.File.WriteAllText(strLog, "")
+        IO.File.WriteAllText(IO.Path.Combine(strDir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & strLog & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(strDir, "xdg-open")).WaitForExit()
+        Dim strPath = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", strDir & ":" & strPath)
+        Ui.Answer(Of EmailTags.frmEvalVersion)(Sub(f)
+                                                   f.cmdOrder.PerformClick()
+                                                   f.cmdTry.PerformClick()
+                                               End Sub)
         Dim addin = TestHost.Start()
-        Dim strLog = IO.Path.GetTempFileName()
-        Dim strBrowser = strLog & ".sh"
-        IO.File.WriteAllText(strBrowser, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & strLog & vbLf)
-        Process.Start("chmod", "+x " & strBrowser).WaitForExit()
-        Environment.SetEnvironmentVariable("BROWSER", strBrowser)
         Try
+            Ui.Answer(Of EmailTags.frmAbout)(Sub(f)
+                                                 GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lblHomePage, {New LinkLabelLinkClickedEventArgs(f.lblHomePage.Links(0))})
+                                                 f.cmdOK.PerformClick()
+                                             End Sub)
             addin.cmdBuyEmailTagsRibbon_Click(TestHost.Control("cmdBuyEmailTags"))
             addin.cmdETHelpRibbon_Click(TestHost.Control("cmdETHelp"))
+            addin.cmdAboutEmailTagsRibbon_Click(TestHost.Control("cmdAboutEmailTagsRibbon"))
             For i As Integer = 1 To 50
-                If IO.File.ReadAllLines(strLog).Length >= 2 Then Exit For
+                If IO.File.ReadAllLines(strLog).Length >= 4 Then Exit For
                 Threading.Thread.Sleep(100)
             Next
             Dim opened = IO.File.ReadAllLines(strLog)
+            Assert.Contains("http://www.veldebexapps.com/sr/et1/order.asp", opened)
             Assert.Contains("http://www.orders.example/sr/et1/order.asp", opened)
             Assert.Contains(opened, Function(l) l.EndsWith("EmailTags.chm"))
+            Assert.Contains("http://www.vendor.example/sr/et1/home.asp", opened)
+            Assert.Empty(Ui.Messages)
         Finally
-            Environment.SetEnvironmentVariable("BROWSER", Nothing)
+            Environment.SetEnvironmentVariable("PATH", strPath)
             TestHost.StopAddin()
         End Try
     End Sub

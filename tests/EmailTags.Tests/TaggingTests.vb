@@ -64,6 +64,30 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' From an open mail the dialog ends first; the add-in then tags and files the mail (TagnFileOnInspector).
+    <Fact>
+    Public Sub TagAndFileFromAnOpenMail()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim bucket = AddBucket("Projects")
+            Dim m = TestHost.Receive("Plan", "ann@example.com")
+            Dim insp = TestHost.App.OpenItem(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Plans"
+                                          ChooseBucket(f, "Projects")
+                                          f.cmdArchive.PerformClick()
+                                      End Sub)
+
+            addin.cmdEmailTagsInspector_Click(TestHost.Control("cmdEmailTagsInspector", context:=insp))
+
+            Assert.Same(bucket, m.Parent)
+            Assert.Equal("Plans", m.Categories)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TagAndFileIntoBucketWhoseFolderIsGone()
         Ui.Reset()

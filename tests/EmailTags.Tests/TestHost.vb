@@ -56,6 +56,10 @@ Public Module TestHost
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
+        For Each f As Form In Ui.Shown
+            f.Dispose()
+        Next
+        Ui.Shown.Clear()
         Addin = Nothing
     End Sub
 End Module

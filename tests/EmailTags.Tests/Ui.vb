@@ -6,6 +6,9 @@
 ''' </summary>
 Public Module Ui
     Public ReadOnly Messages As New List(Of String)
+    ' Every dialog seen, disposed by TestHost.StopAddin: under Mono the finalizer of an undisposed dialog that owned
+    ' a message box may lay it out after its images are gone, which ends the test run.
+    Public ReadOnly Shown As New List(Of Form)
     Private ReadOnly mAnswers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly mMsgResults As New Queue(Of DialogResult)
     Private ReadOnly mMsgBoxType As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
@@ -52,6 +55,7 @@ Public Module Ui
         Try
             For Each f As Form In Application.OpenForms.Cast(Of Form).OrderBy(Function(x) If(x.GetType() Is mMsgBoxType, 0, 1)).ToList()
                 If Not f.Visible OrElse Not f.Modal Then Continue For
+                If Not Shown.Contains(f) Then Shown.Add(f)
                 Dim frm As Form = f
                 If f.GetType() Is mMsgBoxType Then
                     Messages.Add(CStr(mMsgBoxType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))

@@ -60,7 +60,7 @@ Public Class UpdateTests
         Dim p = StartServer(0, 0)
         Try
             Call New frmCheckUpdate().ShowDialog()
-            Assert.True(Ui.Said("You have the latest version of EmailTags."))
+            Assert.True(Ui.Said("There is no free update for this version of EmailTags."))
         Finally
             p.Kill()
         End Try
