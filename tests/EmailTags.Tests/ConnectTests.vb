@@ -99,7 +99,7 @@ Public Class ConnectTests
         Dim addin = TestHost.Start()
         Try
             Ui.Answer(Of EmailTags.frmAbout)(Sub(f)
-                                                 GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lblHomePage, {New LinkLabelLinkClickedEventArgs(f.lblHomePage.Links(0))})
+                                                 Ui.ClickLink(f.lblHomePage)
                                                  f.cmdOK.PerformClick()
                                              End Sub)
             addin.cmdBuyEmailTagsRibbon_Click(TestHost.Control("cmdBuyEmailTags"))

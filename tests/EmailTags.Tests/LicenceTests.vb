@@ -93,9 +93,14 @@ Public Class LicenceTests
                                   f.ShowPage(5)
                                   f.cmdFinish.PerformClick()
                               End Sub)
-        Ui.Answer(Of frmCreateDefaultArchive)(Sub(f) f.cmdOK.PerformClick())
+        Dim blnFits As Boolean
+        Ui.Answer(Of frmCreateDefaultArchive)(Sub(f)
+                                                  blnFits = f.lnkOtherFolders.Bottom <= f.ClientSize.Height
+                                                  f.cmdOK.PerformClick()
+                                              End Sub)
         TestHost.Start(reset:=False)
         Try
+            Assert.True(blnFits) ' the link to the second page is not cut off
             Dim intStores As Integer = TestHost.App.Session.Stores.Count
             Assert.Equal("Email Archive", TestHost.App.Session.Stores.Item(intStores).DisplayName)
             Assert.Equal(1, g_clsArchiveFolders.DataTable.Rows.Count)
@@ -113,6 +118,33 @@ Public Class LicenceTests
             Assert.Equal(intStores, TestHost.App.Session.Stores.Count)
             Assert.Equal(1, g_clsArchiveFolders.DataTable.Rows.Count)
             Assert.False(Ui.Said("Unanswered"))
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' The archive screen's second page opens Settings at the buckets, without the tour button: the tour is running.
+    <Fact>
+    Public Sub ArchiveScreenOpensSettingsAtTheBuckets()
+        Ui.Reset()
+        TestHost.ResetSettings()
+        StartUpDoNotShowSet(False)
+        Ui.Answer(Of frmTour)(Sub(f)
+                                  f.ShowPage(5)
+                                  f.cmdFinish.PerformClick()
+                              End Sub)
+        Ui.Answer(Of frmCreateDefaultArchive)(Sub(f)
+                                                  Ui.ClickLink(f.lnkOtherFolders)
+                                                  f.cmdSettings.PerformClick()
+                                              End Sub)
+        Dim strSeen As String = ""
+        Ui.Answer(Of frmSettings)(Sub(f)
+                                      strSeen = f.cmdShowTour.Visible & "|" & f.tbCtlSettings.SelectedIndex
+                                      f.cmdCancel.PerformClick()
+                                  End Sub)
+        TestHost.Start(reset:=False)
+        Try
+            Assert.Equal("False|1", strSeen)
         Finally
             TestHost.StopAddin()
         End Try

@@ -64,7 +64,8 @@ Public Class TaggingTests
         End Try
     End Sub
 
-    ' From an open mail the dialog ends first; the add-in then tags and files the mail (TagnFileOnInspector).
+    ' From an open mail the dialog ends first, giving the other windows back; the add-in then tags and files the mail
+    ' (TagnFileOnInspector).
     <Fact>
     Public Sub TagAndFileFromAnOpenMail()
         Ui.Reset()
@@ -73,6 +74,8 @@ Public Class TaggingTests
             Dim bucket = AddBucket("Projects")
             Dim m = TestHost.Receive("Plan", "ann@example.com")
             Dim insp = TestHost.App.OpenItem(m)
+            Dim frmWindow As New Form
+            frmWindow.Show()
             Ui.Answer(Of frmTagEmail)(Sub(f)
                                           f.txtTag1.Text = "Plans"
                                           ChooseBucket(f, "Projects")
@@ -83,6 +86,7 @@ Public Class TaggingTests
 
             Assert.Same(bucket, m.Parent)
             Assert.Equal("Plans", m.Categories)
+            Assert.True(frmWindow.Enabled) ' the other windows respond again
         Finally
             TestHost.StopAddin()
         End Try

@@ -34,6 +34,11 @@ Public Module Ui
         mMsgResults.Enqueue(result)
     End Sub
 
+    ''' <summary>Clicks the first link of a LinkLabel, as the mouse does.</summary>
+    Public Sub ClickLink(ByVal lnk As LinkLabel)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lnk, {New LinkLabelLinkClickedEventArgs(lnk.Links(0))})
+    End Sub
+
     ''' <summary>True when a recorded message box text contains the given words.</summary>
     Public Function Said(ByVal words As String) As Boolean
         Return Messages.Any(Function(m) m.Contains(words))
