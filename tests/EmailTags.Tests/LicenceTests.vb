@@ -84,15 +84,20 @@ Public Class LicenceTests
         End Try
     End Sub
 
+    ' The first-run tour, answered with its last page's Finish (the bucket offer left at Yes).
+    Private Sub FinishTour()
+        Ui.Answer(Of frmTour)(Sub(f)
+                                  f.ShowPage(5)
+                                  f.cmdFinish.PerformClick()
+                              End Sub)
+    End Sub
+
     <Fact>
     Public Sub FirstStartCreatesTheEmailArchiveBucketOnce()
         Ui.Reset()
         TestHost.ResetSettings()
         StartUpDoNotShowSet(False)
-        Ui.Answer(Of frmTour)(Sub(f)
-                                  f.ShowPage(5)
-                                  f.cmdFinish.PerformClick()
-                              End Sub)
+        FinishTour()
         Dim blnFits As Boolean
         Ui.Answer(Of frmCreateDefaultArchive)(Sub(f)
                                                   blnFits = f.lnkOtherFolders.Bottom <= f.ClientSize.Height
@@ -108,10 +113,7 @@ Public Class LicenceTests
 
             ' Second start of the same Outlook: the tour no longer offers the bucket.
             TestHost.StopAddin()
-            Ui.Answer(Of frmTour)(Sub(f)
-                                      f.ShowPage(5)
-                                      f.cmdFinish.PerformClick()
-                                  End Sub)
+            FinishTour()
             Ui.Answer(Of frmEvalVersion)(Sub(f) f.cmdTry.PerformClick())
             TestHost.Addin = New Connect
             TestHost.Addin.OnConnection(TestHost.App, Extensibility.ext_ConnectMode.ext_cm_Startup, New Office.COMAddIn("EmailTags.Connect"), Nothing)
@@ -129,10 +131,7 @@ Public Class LicenceTests
         Ui.Reset()
         TestHost.ResetSettings()
         StartUpDoNotShowSet(False)
-        Ui.Answer(Of frmTour)(Sub(f)
-                                  f.ShowPage(5)
-                                  f.cmdFinish.PerformClick()
-                              End Sub)
+        FinishTour()
         Ui.Answer(Of frmCreateDefaultArchive)(Sub(f)
                                                   Ui.ClickLink(f.lnkOtherFolders)
                                                   f.cmdSettings.PerformClick()
