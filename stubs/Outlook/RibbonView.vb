@@ -2,6 +2,7 @@
 ' add-in): plain tool strips rendered from the add-in's customUI XML, whose callbacks are asked by name on the add-in,
 ' and from the CommandBars the add-in builds (Outlook 12).
 Imports System.Xml.Linq
+Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Core = Microsoft.Office.Core
 
 Namespace OutlookStandIn
@@ -131,7 +132,9 @@ Namespace OutlookStandIn
             Return New Core.RibbonControl(e.@id, If(e.@tag, ""), mContext)
         End Function
 
+        ' As in Outlook, a click in a mail window's ribbon first makes that window's inspector the active one.
         Private Sub Act(e As XElement)
+            TryCast(mContext, Outlook.Inspector)?.ActivateInspector()
             If e.@onAction IsNot Nothing Then StandInWindows.CallBack(e.@onAction, Control(e))
         End Sub
 
