@@ -131,7 +131,8 @@ Public Class DynamicMenuItem
                 If g_clsSuggestions.FindAll_GetItemAt(lngBucketIndex) = True Then
                     Call EmailTagOneClick_Click(True)
                 End If
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         Else
             ' supports Search
@@ -156,8 +157,9 @@ Public Class DynamicMenuItem
                     Try
                         frmSearch = New frmSearch
                         frmSearch.ShowDialog()
+                        frmSearch.Dispose()
                     Catch ex As Exception
-                        Err.Clear()
+                        MsgBox(ex.Message)
                     Finally
                         frmSearch = Nothing
                     End Try
@@ -170,7 +172,7 @@ Public Class DynamicMenuItem
                     ' form.
                     frmSearch.Search(g_clsRecentTags.GetTag(lngRecentSearchIndex))
                 Catch ex As Exception
-                    ' Do nothing
+                    MsgBox(ex.Message)
                 Finally
                     frmSearch = Nothing
                 End Try

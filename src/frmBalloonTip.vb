@@ -10,7 +10,7 @@ Public Class frmBalloonTip
 
     Private Sub frmBalloonTip_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Bottom-right of the primary working area, 5 px in from its edges.
-        Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Width - Me.Width - 5, Screen.PrimaryScreen.WorkingArea.Height - Me.Height - 5)
+        Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Right - Me.Width - 5, Screen.PrimaryScreen.WorkingArea.Bottom - Me.Height - 5)
         Timer1.Interval = 1
         Timer1.Start()
         Me.Opacity = 0

@@ -37,5 +37,6 @@ Public Class frmCreateDefaultArchive
         frm.cmdShowTour.Visible = False
         frm.tbCtlSettings.SelectedIndex = 1
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 End Class

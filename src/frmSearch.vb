@@ -299,8 +299,7 @@ Public Class frmSearch
 
                     Else
 
-                        ' If FolderIDGet returns False, no search runs, yet the dialog still
-                        ' closes below.
+                        ' If FolderIDGet returns False, no search runs and the dialog stays open.
                         If FolderIDGet(strFolderID, strFolderNo, True, Me.cboFolder) Then
                             'at this point we are ready to call the Outlook search method
                             'only if a folder was selected.
@@ -312,13 +311,15 @@ Public Class frmSearch
                             If g_OutlookVersion > 14 Then Application.DoEvents()
                             golApp.ActiveExplorer.Search(strSearch, Microsoft.Office.Interop.Outlook.OlSearchScope.olSearchScopeCurrentFolder)
 
+                        Else
+                            Exit Sub
                         End If
 
                     End If
 
                 End If
 
-                ' The dialog closes after any non-empty search request, whichever scope was used.
+                ' The dialog closes after any search that was run, whichever scope was used.
                 Me.Close()
 
             Else
@@ -531,12 +532,13 @@ Public Class frmSearch
             frm.MaintenanceMode = True
             frm.ShowDialog()
             frm.Close()
+            frm.Dispose()
 
             '-- Update autuo-complete list if new tags or deleted tags have occurred.
             If Not Me.lnklblShowAll.Tag Is Nothing AndAlso Me.lnklblShowAll.Tag.Equals(SHOW_ALL) Then
                 LoadAllTags()
-                txtTag1.ReloadAutoCompleteList()
             End If
+            txtTag1.ReloadAutoCompleteList()
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -559,12 +561,13 @@ Public Class frmSearch
             '-- Update autuo-complete list if new tags or deleted tags have occurred.
             If Not Me.lnklblShowAll.Tag Is Nothing AndAlso Me.lnklblShowAll.Tag.Equals(SHOW_ALL) Then
                 LoadAllTags()
-                txtTag1.ReloadAutoCompleteList()
             End If
+            txtTag1.ReloadAutoCompleteList()
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
+            frmConfirm.Dispose()
             frmConfirm = Nothing
         End Try
 

@@ -159,6 +159,7 @@ Public Class frmTagList
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
+            If Not tmp Is Nothing Then tmp.Dispose()
             tmp = Nothing
         End Try
 
@@ -173,6 +174,7 @@ Public Class frmTagList
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
+            tmp.Dispose()
             tmp = Nothing
         End Try
     End Sub

@@ -155,6 +155,7 @@ Public Class frmTour
         End If
         objSettingsForm.tbCtlSettings.SelectedIndex = 1
         objSettingsForm.ShowDialog()
+        objSettingsForm.Dispose()
         ' Buckets may have been added in the settings dialog. Refreshing here updates the labels
         ' and the link text that Finish checks.
         Call ArchiveCreateLabelsUpdate()
