@@ -22,9 +22,9 @@ Module GetCommAddinsOSList
         Dim wProcessorArchitecture As Integer
         Dim wReserved As Integer
         Dim dwPageSize As Integer
-        Dim lpMinimumApplicationAddress As Integer
-        Dim lpMaximumApplicationAddress As Integer
-        Dim dwActiveProcessorMask As Integer
+        Dim lpMinimumApplicationAddress As IntPtr
+        Dim lpMaximumApplicationAddress As IntPtr
+        Dim dwActiveProcessorMask As UIntPtr
         Dim dwNumberOfProcessors As Integer
         Dim dwProcessorType As Integer
         Dim dwAllocationGranularity As Integer
@@ -384,6 +384,9 @@ Module GetCommAddinsOSList
         ' the differing case does not matter.
         currentUserKeys = DoEnumSubKeys("Software\Microsoft\Office\Outlook\Addins", False)
         localMachineKeys = DoEnumSubKeys("SOFTWARE\Microsoft\Office\Outlook\Addins", True)
+        ' A missing key gives Nothing and is listed as no add-ins.
+        If currentUserKeys Is Nothing Then currentUserKeys = New String() {}
+        If localMachineKeys Is Nothing Then localMachineKeys = New String() {}
 
         ' ==== If there are no addins installed exit with a blank.
         currentuserUpper = UBound(currentUserKeys)
@@ -398,7 +401,7 @@ Module GetCommAddinsOSList
 
             ' Current-user keys are indexed by i while i is within their upper bound. After that,
             ' machine keys are taken in order through localMachineCount, which starts at zero.
-            If i <= currentUserUpper And Not currentUserUpper = 0 Then
+            If i <= currentUserUpper Then
                 tempString = "Software\Microsoft\Office\Outlook\Addins\" & currentUserKeys(i)
                 Call GetKeyInfo_Modified(HKEY_CURRENT_USER, tempString, MyArr)
                 ' The section header is written once, before the first current-user entry.
@@ -471,6 +474,8 @@ out:
         ' ==== Get the list of addins from the registry
         currentUserKeys = DoEnumSubKeys("Software\Microsoft\Office\Outlook\Addins", False)
         localMachineKeys = DoEnumSubKeys("SOFTWARE\Microsoft\Office\Outlook\Addins", True)
+        ' A missing current-user key gives Nothing and is listed as no add-ins.
+        If currentUserKeys Is Nothing Then currentUserKeys = New String() {}
 
         Dim numEntries = UBound(currentuserKeys)
 
@@ -478,7 +483,7 @@ out:
         ' ==== The localMachine keys may or may not be populated.
         currentuserUpper = numEntries
         If localmachinekeys Is Nothing = True Then
-            numSubKeys = currentUserUpper + UBound(currentUserKeys) + 2
+            numSubKeys = currentUserUpper + 1
         Else
             ' Same count rule as the plain-text list: each upper bound plus one.
             numSubKeys = currentUserUpper + UBound(localMachineKeys) + 2
@@ -490,7 +495,7 @@ out:
             ' ==== Reset the array containing the registry keys for reading
             ReDim currentKeyInfo(1, 0)
 
-            If i <= currentUserUpper And Not currentUserUpper = 0 Then
+            If i <= currentUserUpper Then
 
                 currentUser = True
 

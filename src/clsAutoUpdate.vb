@@ -81,8 +81,8 @@ Public Class clsAutoUpdate
         Dim today As Date = Date.Today
         If strAutomaticUpdate = "1" Then
             If CheckDue() Then
-                setdate(today)
                 strVersion = UpdateAvailable()
+                If strVersion <> "NoNetConnection" Then setdate(today)
                 If (strVersion <> "") And (strVersion <> "NoNetConnection") Then
                     Dim f2 As New frmCheckingUpdatesTimer
                     f2.frmDownload = frmDownload

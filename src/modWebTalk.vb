@@ -5,7 +5,7 @@ Module modWebTalk
             ByVal lAccessType As Integer, _
             ByVal sProxyName As String, _
             ByVal sProxyBypass As String, _
-            ByVal lFlags As Integer) As Integer
+            ByVal lFlags As Integer) As IntPtr
     End Function
 
     'Declare an Access Constant. Used for InternetOpen()
@@ -21,21 +21,21 @@ Module modWebTalk
     Private Const INTERNET_FLAG_RELOAD = &H80000000
 
     ' Open the URL
-    Private Declare Function InternetOpenUrl Lib "wininet" Alias "InternetOpenUrlA" (ByVal hOpen As Integer, _
+    Private Declare Function InternetOpenUrl Lib "wininet" Alias "InternetOpenUrlA" (ByVal hOpen As IntPtr, _
             ByVal sUrl As String, _
             ByVal sHeaders As String, _
             ByVal lLength As Integer, _
             ByVal lFlags As Integer, _
-            ByVal lContext As Integer) As Integer
+            ByVal lContext As Integer) As IntPtr
 
     ' Read the URL
-    Private Declare Function InternetReadFile Lib "wininet.dll" (ByVal hFile As Integer, _
+    Private Declare Function InternetReadFile Lib "wininet.dll" (ByVal hFile As IntPtr, _
             ByVal sBuffer As String, _
             ByVal lNumBytesToRead As Integer, _
             ByRef lNumberOfBytesRead As Integer) As Integer
 
     ' Close the URL
-    Private Declare Function InternetCloseHandle Lib "wininet.dll" (ByVal hInet As Integer) As Integer
+    Private Declare Function InternetCloseHandle Lib "wininet.dll" (ByVal hInet As IntPtr) As Integer
 
     ''' <summary>
     ''' Reads the page in chunks of up to 2048 characters and joins them. Returns an empty string if
@@ -47,8 +47,8 @@ Module modWebTalk
         Dim lNumberOfBytesRead As Integer
         Dim bDoLoop As Boolean
         Dim bRet As Boolean
-        Dim hOpen As Integer
-        Dim hUrl As Integer
+        Dim hOpen As IntPtr
+        Dim hUrl As IntPtr
 
         sBuffer = New String(Chr(32), 2048)
 
@@ -92,8 +92,8 @@ Module modWebTalk
         End While
 
         'Now close the Internet connection
-        If hUrl Then InternetCloseHandle(hUrl)
-        If hOpen Then InternetCloseHandle(hOpen)
+        If hUrl <> IntPtr.Zero Then InternetCloseHandle(hUrl)
+        If hOpen <> IntPtr.Zero Then InternetCloseHandle(hOpen)
 
         Return zOpenURL
     End Function

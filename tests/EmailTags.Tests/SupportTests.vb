@@ -19,6 +19,35 @@ Public Class SupportTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub ContactSupportListsCurrentUserAddinsWithoutMachineKey(ByVal intCount As Integer)
+        ' Mono's machine store has no Outlook add-ins key; the current-user add-ins must still be listed.
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Dim objKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Office\Outlook\Addins")
+        Try
+            For i As Integer = 1 To intCount
+                objKey.CreateSubKey("Test" & i & ".Connect").SetValue("FriendlyName", "Test Addin " & i)
+            Next
+            addin.cmdETContactSupportRibbon_Click(TestHost.Control("cmdETContactSupport_veldebextab"))
+
+            Dim mail As Outlook.MailItem = TestHost.App.Inspectors(TestHost.App.Inspectors.Count).CurrentItem
+            Dim strCurrentUser As String = Split(Split(mail.HTMLBody, "Local Machine Add-ins:")(0), "Current User Add-ins:")(1)
+            For i As Integer = 1 To intCount
+                Assert.Contains(">Test Addin " & i & "<", strCurrentUser)
+                Assert.Contains("Name: Test Addin " & i & vbNewLine, AddinsGetList())
+            Next
+        Finally
+            For i As Integer = 1 To intCount
+                objKey.DeleteSubKeyTree("Test" & i & ".Connect", False)
+            Next
+            objKey.Close()
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NewMailShowsBalloonOnceIn30MinutesAndNoneWhenTurnedOff()
         Ui.Reset()
