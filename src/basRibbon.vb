@@ -440,7 +440,7 @@ Module basRibbon
 
         Dim strCats As String
         Dim strFolderType As String
-        Dim strFolderID As String
+        Dim strFolderID As String = ""
         Dim strStoreID As String
         Dim objArchiveFolder As Outlook.Folder
         gReminderLastShown = Now()

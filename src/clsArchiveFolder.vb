@@ -104,11 +104,13 @@ Public Class clsArchiveFolder
 
         Try
             sw = New System.IO.StringWriter
-            ' If serialisation fails, the body below is overwritten with an empty string.
+            ' If serialisation fails, the error is shown and the item body is left as it was.
             dt.WriteXml(sw, XmlWriteMode.WriteSchema, False)
             strMsgBody = sw.ToString
         Catch ex As Exception
-            strMsgBody = ""
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, "Error:clsArchiveFolder.SaveEmail - " & g_AppTitle)
+            SaveEmail = False
+            Exit Function
         End Try
 
         Try
@@ -232,14 +234,12 @@ Public Class clsArchiveFolder
 
     '7-26-2007
     Public Function Delete(ByVal strFolderID As String, ByVal strStoreID As String) As Boolean
-        If mPath = "" Or _
-            mName = "" Or _
-            mStoreID = "" Or _
-            mFolderID = "" Then Exit Function
+        If strStoreID = "" Or _
+            strFolderID = "" Then Exit Function
 
         Dim rows() As DataRow
         Try
-            rows = mDataSet.Tables(mTableName).Select("strFolderID = '" & mFolderID & "' AND strStoreID='" & mStoreID & "'")
+            rows = mDataSet.Tables(mTableName).Select("strFolderID = '" & strFolderID & "' AND strStoreID='" & strStoreID & "'")
             If rows.Length.Equals(0) = False Then
                 rows(rows.GetLowerBound(0)).Delete()
             End If

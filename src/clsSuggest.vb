@@ -141,13 +141,15 @@ Public Class clsSuggest
 
         Try
             Dim stwrtr As New StringWriter()
-            ' WriteSchema is needed for Load's ReadSchema. If serialization fails, the mail body
-            ' is overwritten with an empty string.
+            ' WriteSchema is needed for Load's ReadSchema. If serialization fails, the error is
+            ' shown and the mail body is left as it was.
             dt.WriteXml(stwrtr, XmlWriteMode.WriteSchema, False)
             strXML = stwrtr.ToString()
 
         Catch ex As Exception
-            strXML = ""
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, "Error:clsSuggest.SaveEmail - " & g_AppTitle)
+            SaveEmail = False
+            Exit Function
         End Try
 
         'Save this to a e-mail
@@ -427,7 +429,7 @@ Public Class clsSuggest
 	''' Keeps the matches, newest first, for FindAll_GetItemAt. Returns how many matched.
 	''' </summary>
 	Public Function FindAll(ByVal strEMailAddress As String) As Integer
-		ReDim mdrFindAllFiltered(0)
+		ReDim mdrFindAllFiltered(-1)
 
 		Try
             mdrFindAllFiltered = mDataSet.Tables(mTableName).Select("strEmailAddress = '" & Replace(strEMailAddress, "'", "''") & "'", "dtmLastUsed DESC")

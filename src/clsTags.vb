@@ -106,8 +106,11 @@ Public Class clsTags
             Dim sw As New System.IO.StringWriter
             dt.WriteXml(sw, XmlWriteMode.WriteSchema, False)
             strXML = sw.ToString
-        Catch
-            strXML = ""
+        Catch ex As Exception
+            ' The body is left as it was, so the stored tags stay.
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, "Error:clsTags.SaveEmail - " & g_AppTitle)
+            SaveEmail = False
+            Exit Function
         End Try
         Try
             '' Lookup for the Unique email by subject

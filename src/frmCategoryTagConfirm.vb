@@ -59,9 +59,13 @@ Public Class frmCategoryTagConfirm
             End If
 
         Catch ex As Exception
-            ' Restores the cursor and Cancel so the dialog can still be closed after a failure.
+            ' Says why the sync stopped and brings back the choices, OK and Cancel, so the dialog
+            ' can be run again or closed after a failure.
             Me.Cursor = System.Windows.Forms.Cursors.Default
+            pnlCheckBoxed.Visible = True
+            cmdOK.Enabled = True
             cmdCancel.Enabled = True
+            MsgBox("Error occurred while syncing tags and categories." & vbCrLf & "Error: " & ex.Message, MsgBoxStyle.Information, "Sync Tags and Categories - " & g_AppTitle)
         End Try
     End Sub
 

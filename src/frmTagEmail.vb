@@ -986,7 +986,7 @@ NextRow:
             targetFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDeletedItems)
             If Not targetFolder Is Nothing Then
 
-                If Not txtTag1.Text.Trim = "" Then strSendTagProp = strSendTagProp & "Tags:=" & ";"
+                If Not txtTag1.Text.Trim = "" Then strSendTagProp = strSendTagProp & "Tags:=" & CategoriesString() & ";"
                 strSendTagProp = strSendTagProp & "Folder:=" & targetFolder.EntryID & ";" & "Store:=" & targetFolder.StoreID & ";"
 
                 If Me.Mode.Equals("SENDnTAG") Then strSendTagProp = strSendTagProp & "PromptOnSend:=False;"

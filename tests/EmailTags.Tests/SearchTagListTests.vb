@@ -195,4 +195,36 @@ Public Class SearchTagListTests
         End Try
     End Sub
 
+    ' A sync that fails (here the Tags settings mail no longer holds a table) says so and gives the
+    ' dialog's choices and buttons back.
+    <Fact>
+    Public Sub SyncFailureIsToldAndTheDialogCanClose()
+        Ui.Reset()
+        TestHost.Start()
+        Try
+            Dim objItems As Outlook.Items = CreateProgSettingsFolder().Items
+            Dim objTags As Outlook.MailItem = Enumerable.Range(1, objItems.Count).Select(Function(i) objItems.Item(i)).First(Function(x) x.Subject = "Tags")
+            objTags.Body = "damaged"
+            objTags.Save()
+            g_clsTags = New clsTags
+            g_clsTags.Load()
+            Dim blnChoicesBack As Boolean
+            Ui.Answer(Of frmCategoryTagConfirm)(Sub(f)
+                                                    f.chkMasterToTags.Checked = True
+                                                    f.cmdOK.PerformClick()
+                                                    blnChoicesBack = f.pnlCheckBoxed.Visible And f.cmdOK.Enabled
+                                                    f.cmdCancel.PerformClick()
+                                                End Sub)
+
+            Dim frm As New frmCategoryTagConfirm
+            frm.ShowDialog()
+
+            Assert.True(Ui.Said("Error occurred while syncing tags and categories."))
+            Assert.True(blnChoicesBack)
+            Assert.Empty(Ui.Messages.Where(Function(m) m.StartsWith("Unanswered")))
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
 End Class

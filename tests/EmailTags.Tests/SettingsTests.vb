@@ -79,6 +79,24 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ' Delete removes the bucket whose IDs it is given, not the entry last edited.
+    <Fact>
+    Public Sub DeleteRemovesTheBucketWithTheGivenIDs()
+        Ui.Reset()
+        TestHost.Start()
+        Try
+            Dim objOld = AddBucket("Old")
+            AddBucket("New")
+
+            Assert.True(g_clsArchiveFolders.Delete(objOld.EntryID, objOld.StoreID))
+
+            Assert.Empty(g_clsArchiveFolders.DataTable.Select("strName = 'Old'"))
+            Assert.Single(g_clsArchiveFolders.DataTable.Select("strName = 'New'"))
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
     Private Function ArchiveFoldersBody() As String
         Dim objItems As Outlook.Items = CreateProgSettingsFolder().Items
         For i As Integer = 1 To objItems.Count

@@ -227,4 +227,53 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' Send & Delete: the entered tags go into ETSendnTag with the Deleted Items folder, so the sent mail is tagged
+    ' there.
+    <Fact>
+    Public Sub SendAndDeleteTagsTheSentMail()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            Dim m As Outlook.MailItem = TestHost.App.CreateItem(Outlook.OlItemType.olMailItem)
+            m.To = "bob@example.com"
+            TestHost.App.OpenItem(m)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Quote"
+                                          f.cmdSendDelete.PerformClick()
+                                      End Sub)
+
+            addin.cmdETComposeSendnTag_Click(TestHost.Control("cmdETComposeSendnTag"))
+
+            Assert.True(m.Sent)
+            Assert.Same(TestHost.App.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDeletedItems), m.Parent)
+            Assert.Equal("Quote", m.Categories)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' A suggestion or tag whose text cannot be written as XML (a lone surrogate) is reported, and the
+    ' suggestions and tags already stored in the settings mails stay.
+    <Fact>
+    Public Sub SuggestionThatCannotBeWrittenKeepsTheStoredOnes()
+        Ui.Reset()
+        TestHost.Start()
+        Try
+            SuggestionUpdate("Client", "", "", "", TestHost.Receive("Order", "ann@example.com"))
+            SuggestionUpdate("Bad" & ChrW(&HD800), "", "", "", TestHost.Receive("Offer", "bob@example.com"))
+
+            TagsUpdate("Client", Now)
+            TagsUpdate("Bad" & ChrW(&HD800), Now)
+
+            Assert.True(Ui.Said("surrogate"))
+            Dim objItems As Outlook.Items = CreateProgSettingsFolder().Items
+            Dim strBody As String = Enumerable.Range(1, objItems.Count).Select(Function(i) objItems.Item(i)).First(Function(x) x.Subject = "Suggestions").Body
+            Assert.Contains("ann@example.com", strBody)
+            strBody = Enumerable.Range(1, objItems.Count).Select(Function(i) objItems.Item(i)).First(Function(x) x.Subject = "Tags").Body
+            Assert.Contains("Client", strBody)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
 End Class
