@@ -66,7 +66,8 @@ Public Class TextBoxSpecial
 #Region "CONTROL EVENTS"
     Private Sub txtMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMain.KeyDown
 
-        If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Tab Then
+        ' Tab reaches KeyDown only after PreviewKeyDown has confirmed it.
+        If e.KeyCode = Keys.Enter Then
             ControlsRefresh()
             RaiseEvent ControlValidated(True)
         End If
@@ -87,7 +88,7 @@ Public Class TextBoxSpecial
         ' unlocks the box.
         txtMain.Text = ""
         ControlsRefresh()
-        txtAutoComplete1.ListShown = False
+        If txtAutoComplete1 IsNot Nothing Then txtAutoComplete1.ListShown = False
         RaiseEvent DeleteClicked()
     End Sub
 
@@ -122,7 +123,7 @@ Public Class TextBoxSpecial
     Private Sub txtMain_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMain.Validated
         ' While the suggestion list is open, focus leaves for the list, so the tag is not locked
         ' yet.
-        If Not txtAutoComplete1.ListShown Then
+        If txtAutoComplete1 Is Nothing OrElse Not txtAutoComplete1.ListShown Then
             ControlsRefresh()
 
 
@@ -167,14 +168,16 @@ Public Class TextBoxSpecial
         txtMain.AutoCompleteCustomSource = strtags
 
 
-        ' A reload refreshes the existing helper; only the first load creates it.
+        ' A reload refreshes the existing helper, or creates it when Load ran without g_clsTags.
         If blnSkip Then
             If txtAutoComplete1 IsNot Nothing Then
                 txtAutoComplete1.AutoCompleteListReload()
+            Else
+                txtAutoComplete1 = New TextBoxWithAdvAutoComplete(txtMain, txtMain)
             End If
         Else
 
-            txtAutoComplete1 = New TextBoxWithAdvAutoComplete(txtMain, Nothing)
+            txtAutoComplete1 = New TextBoxWithAdvAutoComplete(txtMain, txtMain)
         End If
 
     End Sub
@@ -202,7 +205,7 @@ Public Class TextBoxSpecial
 
     Private Sub TextBoxSpecial_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
         ' Same rule as txtMain_Validated: no locking while the suggestion list is open.
-        If Not txtAutoComplete1.ListShown Then
+        If txtAutoComplete1 Is Nothing OrElse Not txtAutoComplete1.ListShown Then
             ControlsRefresh()
 
             RaiseEvent ControlValidated(False)

@@ -106,7 +106,7 @@ Public Class TextBoxSpecial_1
         ' takes the empty branch.
         txtMain.Text = ""
         ControlsRefresh()
-        txtAutoComplete1.ListShown = False
+        If Not txtAutoComplete1 Is Nothing Then txtAutoComplete1.ListShown = False
         RaiseEvent DeleteClicked()
         ' Must follow the text reset, since TextChanged hides the hint.
         lblDefaultText.Visible = True
@@ -115,7 +115,7 @@ Public Class TextBoxSpecial_1
 
     Private Sub txtMain_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles txtMain.PreviewKeyDown
         ' With the list closed, Tab is not marked as input, so the later branches never see it.
-        If Not txtAutoComplete1.ListShown And e.KeyCode = System.Windows.Forms.Keys.Tab Then
+        If (txtAutoComplete1 Is Nothing OrElse Not txtAutoComplete1.ListShown) And e.KeyCode = System.Windows.Forms.Keys.Tab Then
             'Pass it off to KeyDown to change focus
             Exit Sub
         End If
@@ -126,7 +126,7 @@ Public Class TextBoxSpecial_1
             ' Marks the key as input so the text box keeps it and KeyDown receives it.
             e.IsInputKey = True
         End If
-        If txtAutoComplete1.ListShown And (e.KeyCode = System.Windows.Forms.Keys.Escape Or e.KeyCode = System.Windows.Forms.Keys.Enter Or e.KeyCode = System.Windows.Forms.Keys.Tab) Then
+        If Not txtAutoComplete1 Is Nothing AndAlso txtAutoComplete1.ListShown And (e.KeyCode = System.Windows.Forms.Keys.Escape Or e.KeyCode = System.Windows.Forms.Keys.Enter Or e.KeyCode = System.Windows.Forms.Keys.Tab) Then
             ControlsRefresh()
 
             RaiseEvent ControlValidated(True)
@@ -164,7 +164,7 @@ Public Class TextBoxSpecial_1
     ''' Skipped while the list is open so choosing a suggestion does not validate early.
     ''' </summary>
     Private Sub txtMain_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMain.Validated
-        If txtAutoComplete1.ListShown = False Then
+        If txtAutoComplete1 Is Nothing OrElse txtAutoComplete1.ListShown = False Then
             ControlsRefresh()
 
             RaiseEvent ControlValidated(False)
@@ -221,9 +221,12 @@ Public Class TextBoxSpecial_1
 
                 txtAutoComplete1.AutoCompleteListReload()
 
+            Else
+                ' Load ran without g_clsTags, so the first reload after it is set creates the helper.
+                txtAutoComplete1 = New TextBoxWithAdvAutoComplete(Me.txtMain, pctTextBoxSpecial)
             End If
         Else
-            ' Created once on Load; later reloads pass blnSkip to refresh this same helper.
+            ' Created on Load; later reloads pass blnSkip to refresh this same helper.
             txtAutoComplete1 = New TextBoxWithAdvAutoComplete(Me.txtMain, pctTextBoxSpecial)
 
 
@@ -256,7 +259,7 @@ Public Class TextBoxSpecial_1
     End Sub
 
     Private Sub TextBoxSpecial_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        If txtAutoComplete1.ListShown = False Then
+        If txtAutoComplete1 Is Nothing OrElse txtAutoComplete1.ListShown = False Then
             ControlsRefresh()
 
             RaiseEvent ControlValidated(False)

@@ -21,7 +21,7 @@ Public Class TextBoxWithAdvAutoComplete
     Public Event ControlValidated As ControlValidatedEventHandler
 
 
-    Public Sub New(ByVal txt As TextBox, ByVal pct As PictureBox) 'constructor
+    Public Sub New(ByVal txt As TextBox, ByVal pct As Control) 'constructor: the list opens under pct
         Me.mtxtBox = txt
 
         Try
@@ -123,7 +123,8 @@ Public Class TextBoxWithAdvAutoComplete
                             mlstSuggestions.Items.Clear()
                             mlstSuggestions.Items.AddRange(sa)
                             mlstSuggestions.Visible = True
-                            RaiseEvent ListDown(True)
+                            ' False when VisibleChanged hid the list again after an Escape.
+                            RaiseEvent ListDown(mlstSuggestions.Visible)
 
                             ' Delete and Backspace skip inline completion, otherwise the removed
                             ' text would be appended again at once.
@@ -139,7 +140,7 @@ Public Class TextBoxWithAdvAutoComplete
                                     mtxtBox.SelectionLength = mtxtBox.Text.Length - intTemp + 1
                                 End If
                             End If
-                            RaiseEvent ListDown(True)
+                            RaiseEvent ListDown(mlstSuggestions.Visible)
                         End If
 
                     Catch exi As Exception
@@ -228,10 +229,11 @@ Public Class TextBoxWithAdvAutoComplete
             mtxtBox.SelectionStart = mtxtBox.Text.Length
 
             SendKeys.SendWait("{BACKSPACE}")
+            Exit Sub
         End If
 
         ' Arrow keys stay in the list for navigation; any other key moves focus back to the text
-        ' box and is replayed there with SendKeys.
+        ' box, and a character key is replayed there with SendKeys.
         If Not ((e.KeyCode = Keys.Up) Or (e.KeyCode = Keys.Down) Or (e.KeyCode = Keys.Right) Or (e.KeyCode = Keys.Left)) Then 'characters that go to the text box must be sent there
             mtxtBox.Focus()
             mtxtBox.SelectionStart = mtxtBox.Text.Length
@@ -241,10 +243,13 @@ Public Class TextBoxWithAdvAutoComplete
             Else
 
                 ' Chr of the OemComma key value is not a comma, so the delimiter itself is sent.
+                ' Only digit and space key values are their own characters; other keys are not typed.
                 If e.KeyCode = Keys.OemComma Then
                     SendKeys.SendWait(strDelimeter) 'comma character
-                Else
+                ElseIf (e.KeyCode >= Keys.D0 And e.KeyCode <= Keys.D9) Or e.KeyCode = Keys.Space Then
                     SendKeys.SendWait(Chr(e.KeyValue))
+                ElseIf e.KeyCode >= Keys.NumPad0 And e.KeyCode <= Keys.NumPad9 Then
+                    SendKeys.SendWait(CStr(e.KeyValue - Keys.NumPad0))
                 End If
             End If
         End If
