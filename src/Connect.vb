@@ -9,7 +9,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Outlook loads this class by its ProgId and GUID. g_strProgID, read from the COM add-in, also
-''' builds the "&lt;!...&gt;" OnAction of the context menu button.
+''' builds the "!&lt;...&gt;" OnAction of the context menu button.
 ''' </summary>
 <GuidAttribute("27B57C10-FB08-4E76-9D2D-30E0D03E0205"), _
 ProgIdAttribute("EmailTags.Connect")> _
@@ -335,9 +335,26 @@ Public Class Connect
                 ' reads g_OutlookVersion, which it sets.
                 InitHandler()
 
+                ' The tables, the Inspectors and both Items collections are set up here as above:
+                ' the compose window of a Send To start and any window opened later use them.
+                UpgradeDataFile()
+                UpgradeArchiveFolderDataFile()
+                g_clsTags = New clsTags
+                g_clsTags.Load()
+                g_clsRecentTags = New clsRecentTags
+                g_clsRecentTags.Load()
+                g_clsSuggestions = New clsSuggest
+                g_clsSuggestions.Load()
+                g_clsArchiveFolders = New clsArchiveFolder
+                g_clsArchiveFolders.Load()
+                m_objNS = m_objOutlook.GetNamespace("MAPI")
+                m_colInspectors = m_objOutlook.Inspectors
+                Me.oSentItems = m_objNS.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderSentMail).Items
+                Me.oInboxItems = m_objNS.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox).Items
+
                 If SendToMailRecipient() And g_OutlookVersion > 10 Then
-                    ' Opens an explorer, then InitHandler runs again for it.
-                    CObj(m_colExplorers).NewExplorer()
+                    ' Opens an explorer on the Inbox, then InitHandler runs again for it.
+                    m_objNS.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox).GetExplorer.Display()
 
                     InitHandler()
 
@@ -608,6 +625,7 @@ L1:
                 intErrLocation = 2
 
                 Me.oSentItems = Nothing
+                Me.oInboxItems = Nothing
 
                 intErrLocation = 3
 
@@ -811,7 +829,7 @@ L1:
     ''' <summary>
     ''' Adds "Tag It!" at the top of the context menu when the first selected item is mail and the
     ''' current folder is not the Outbox. The button is kept in a WithEvents field so its Click
-    ''' reaches oExpRightClick_ETTags_Click. The "&lt;!ProgId&gt;" OnAction directs it to this
+    ''' reaches oExpRightClick_ETTags_Click. The "!&lt;ProgId&gt;" OnAction directs it to this
     ''' add-in. An empty selection throws, and the message box shows the error.
     ''' </summary>
     Private Sub m_objOutlook_ItemContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Selection As Microsoft.Office.Interop.Outlook.Selection) Handles m_objOutlook.ItemContextMenuDisplay
@@ -828,7 +846,7 @@ L1:
                         .Style = MsoButtonStyle.msoButtonIconAndCaption
                         .Caption = "Tag It!"
                         .Picture = ImageConverter.Convert(My.Resources.et_16x16)
-                        .OnAction = "<!" & g_strProgID & ">"
+                        .OnAction = "!<" & g_strProgID & ">"
                     End With
 
                 End If
@@ -1022,7 +1040,7 @@ L1:
             entryIDNow = Nothing
 
         Catch exErr As Exception
-            Return CStr(False)
+            Return "No Suggestion"
         End Try
 
         Try
@@ -1154,7 +1172,7 @@ L1:
                 szXML.Append( _
                       " <button id=""cmdRecentSearch" & intMenuCount.ToString & """ " & _
                         "onAction=""cmdRecentSearch_Click"" " & _
-                        "label=""" & strTagName & """ tag=""" & strTagName & """/> " _
+                        "label=""" & System.Security.SecurityElement.Escape(strTagName) & """ tag=""" & System.Security.SecurityElement.Escape(strTagName) & """/> " _
                     )
             Next
         End If
@@ -1376,17 +1394,17 @@ L1:
                     If dr.Item("strDefaultFor") <> "0" Then
                         'default for in / out
                         strXML = strXML & "<button id=""btnETGotoBucket" & intCount.ToString & """ label=""" _
-                                & IIf(dr.Item("strDefaultFor") = Str$(2).Trim, strDefaultINTag, _
+                                & System.Security.SecurityElement.Escape(IIf(dr.Item("strDefaultFor") = Str$(2).Trim, strDefaultINTag, _
                                         IIf(dr.Item("strDefaultFor") = Str$(1).Trim, strDefaultOUTTag, strDefaultTag)) _
-                                & dr.Item("strName") & """ tag=""" _
+                                & dr.Item("strName")) & """ tag=""" _
                                 & dr.Item("strFolderID") & ";" & dr.Item("strStoreID") & """" _
                                 & " onAction=""btnETGotoBucket_Click""" _
-                                & " supertip=""" & dr.Item("strPath") & """ />"
+                                & " supertip=""" & System.Security.SecurityElement.Escape(dr.Item("strPath").ToString) & """ />"
                     Else
-                        strXML = strXML & "<button id=""btnETGotoBucket" & intCount.ToString & """ label=""" & dr.Item("strName") & """ tag=""" _
+                        strXML = strXML & "<button id=""btnETGotoBucket" & intCount.ToString & """ label=""" & System.Security.SecurityElement.Escape(dr.Item("strName").ToString) & """ tag=""" _
                                 & dr.Item("strFolderID") & ";" & dr.Item("strStoreID") & """" _
                                 & " onAction=""btnETGotoBucket_Click""" _
-                                & " supertip=""" & dr.Item("strPath") & """ />"
+                                & " supertip=""" & System.Security.SecurityElement.Escape(dr.Item("strPath").ToString) & """ />"
                     End If
                 Next
             End If

@@ -4,8 +4,8 @@ Module basOutExpl
     Public blnAddinOnConnectionAddExpl As Boolean
 
     ''' <summary>
-    ''' Stores the wrapper under g_WrapperIDExpl before InitButton; the ID advances only after
-    ''' InitButton returns.
+    ''' Stores the wrapper under g_WrapperIDExpl and advances the ID before InitButton, so a
+    ''' failure there leaves no duplicate key for the next explorer. Errors are shown.
     ''' </summary>
     Sub AddExpl(ByVal Explorer As Outlook.Explorer)
         'Adds and Explorer
@@ -20,9 +20,8 @@ Module basOutExpl
                 g_colExplWrap = New Collection
             End If
             g_colExplWrap.Add(lobjExplWrap, CStr(g_WrapperIDExpl))
-            lobjExplWrap.InitButton()
-
             g_WrapperIDExpl = g_WrapperIDExpl + 1
+            lobjExplWrap.InitButton()
 
             ' Licence check and startup screens run only while gStartUpScreensShows is false. A
             ' UserKey that DisabledUnlockCode rejects overrides the loaded licence.
@@ -33,6 +32,7 @@ Module basOutExpl
             End If
 
         Catch ex As Exception
+            MsgBox("Error " & Err.Number & ": " & ex.Message, MsgBoxStyle.Exclamation, "basOutExpl.AddExpl - " & g_AppTitle)
         End Try
         lobjExplWrap = Nothing
     End Sub

@@ -190,7 +190,7 @@ Module basRibbon
             ' SearchSplitMenus. For example, 12 tags give 8 buttons and 3 tags give 3. IIf
             ' evaluates both branches, which is harmless here because both are plain values.
             For intCount = 1 To CInt(IIf(drtagcount.Length > 8, 8, drtagcount.Length))
-                strTagCount = CStr(drtagcount(intCount - 1).Item(0))
+                strTagCount = System.Security.SecurityElement.Escape(CStr(drtagcount(intCount - 1).Item(0)))
                 strRecentMenus = strRecentMenus & " <button id=""cmdRecentSearch" & intCount.ToString & """ onAction=""cmdRecentSearch_Click"" label=""" & strTagCount & """ tag=""" & strTagCount & """ /> "
             Next
         End If

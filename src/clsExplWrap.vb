@@ -35,6 +35,7 @@ Class clsExplWrap
     Private WithEvents cbrpopETGotoBucket As Office.CommandBarPopup
     Private ETRecentSearchButtons As Collection
     Private ETGotoBucketButtons As Collection
+    Private ETOneClickButtons As Collection
 
     Private WithEvents gcmdTools_ETSettings As CommandBarButton
     Private WithEvents gcmdTools_ETCheckUpdate As CommandBarButton
@@ -267,6 +268,7 @@ Class clsExplWrap
             For ii = cbrpopEmailTagOneClickDrop.Controls.Count To 1 Step -1
                 cbrpopEmailTagOneClickDrop.Controls(ii).Delete()
             Next
+            ETOneClickButtons = New Collection
 
             Try
                 ' No suggestions are offered in the Outbox, for non-mail selections, or when any
@@ -349,7 +351,7 @@ Class clsExplWrap
                                 .Tag = DateTime.Now.ToFileTime & Key.ToString & ":OneClickSuggestion:" & ii.ToString
                                 .TooltipText = g_clsSuggestions.FolderType
                             End With
-                            AddButtonHandler(cbrctl, False)
+                            ETOneClickButtons.Add(New DynamicMenuItem With {.aControl = cbrctl})
                         End If
                     Next ii
                 End With
@@ -467,7 +469,7 @@ Class clsExplWrap
                     .Tag = DateTime.Now.ToFileTime & Key.ToString & ":GotoBucket:" & -2
                     .TooltipText = "Add New Bucket/Folder"
                 End With
-                AddGotoBucketButtonHandler(cbrctl, True)
+                AddGotoBucketButtonHandler(cbrctl, False)
 
                 blnGotoBucketDropdownUpdated = True
             End If
@@ -552,7 +554,7 @@ Class clsExplWrap
 
     Public Sub SetToolbarUserSettings()
         If g_OutlookVersion >= 14 Then
-            m_cbrBar.Visible = False
+            If m_cbrBar IsNot Nothing Then m_cbrBar.Visible = False
             Exit Sub
         End If
 

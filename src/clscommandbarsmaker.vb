@@ -150,7 +150,7 @@ Public Class clsCommandBarsMaker
                 .Style = Style
                 .BeginGroup = ShowDivider
                 .Tag = Tag
-                .OnAction = "<!" & ProgID & ">"
+                .OnAction = "!<" & ProgID & ">"
                 .TooltipText = TipText
             End With
         End If

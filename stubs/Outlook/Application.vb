@@ -54,7 +54,7 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Public Sub New(Optional version As String = Nothing)
             _Version = If(version, GetSetting("OutlookStandIn", "Settings", "Version", "14.0.0.7015"))
-            _Explorers = New ExplorersClass(Me)
+            _Explorers = New Explorers
             _Session = New [NameSpace](Me)
             ActivateExplorer(AddExplorer(_Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox)))
         End Sub
@@ -296,21 +296,6 @@ Namespace Microsoft.Office.Interop.Outlook
         Friend Sub AddNew(e As Explorer)
             List.Add(e)
             RaiseEvent NewExplorer(e)
-        End Sub
-    End Class
-
-    ' The run-time type of Application.Explorers: the add-in calls CObj(Explorers).NewExplorer() late-bound (Outlook has
-    ' no such method; here it opens a new explorer on the Inbox).
-    Friend Class ExplorersClass
-        Inherits Explorers
-        Private ReadOnly mApp As Application
-
-        Friend Sub New(app As Application)
-            mApp = app
-        End Sub
-
-        Public Shadows Sub NewExplorer()
-            mApp.AddExplorer(mApp.Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox)).Display()
         End Sub
     End Class
 

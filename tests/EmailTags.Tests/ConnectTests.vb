@@ -80,6 +80,72 @@ Public Class ConnectTests
         End Try
     End Sub
 
+    ' Send To > Mail Recipient: Outlook starts with one compose window and no explorer. The add-in opens an
+    ' explorer on the Inbox, loads its tables and hooks Sent Items, so Send & Tag tags the sent mail.
+    <Fact>
+    Public Sub SendToStartWithoutExplorerLoadsTablesAndSendAndTagWorks()
+        Ui.Reset()
+        TestHost.ResetSettings()
+        TestHost.App = New Outlook.Application("14.0.0.7015")
+        TestHost.App.ActiveExplorer().CloseExplorer()
+        Dim m As Outlook.MailItem = TestHost.App.CreateItem(Outlook.OlItemType.olMailItem)
+        m.To = "bob@example.com"
+        TestHost.App.OpenItem(m)
+        TestHost.Addin = New Connect
+        Ui.Answer(Of frmEvalVersion)(Sub(f) f.cmdTry.PerformClick())
+        Try
+            TestHost.Addin.OnConnection(TestHost.App, Extensibility.ext_ConnectMode.ext_cm_Startup, New Office.COMAddIn("EmailTags.Connect"), Nothing)
+            Assert.Equal(1, TestHost.App.Explorers.Count)
+            Ui.Answer(Of frmTagEmail)(Sub(f)
+                                          f.txtTag1.Text = "Quote"
+                                          f.cmdSendTag.PerformClick()
+                                      End Sub)
+            TestHost.Addin.cmdETComposeSendnTag_Click(TestHost.Control("cmdETComposeSendnTag"))
+            Assert.True(m.Sent)
+            Assert.Equal("Quote", m.Categories)
+            Assert.Contains("Quote", TestHost.Addin.myRibbonGetContent(TestHost.Control("cmdTagSearch")))
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' Tag and folder names with & " < > show as written in the recent-search and Goto Bucket menus.
+    <Fact>
+    Public Sub DynamicMenusShowNamesWithXmlCharacters()
+        Ui.Reset()
+        Dim addin = TestHost.Start()
+        Try
+            g_clsTags.Tag = "R&D ""<2>"""
+            g_clsTags.LastUsed = Now
+            g_clsTags.Upate()
+            AddBucket("Bills & ""Tax""")
+            AddBucket("<Clients>", 2)
+            Dim recent = XDocument.Parse(addin.myRibbonGetContent(TestHost.Control("cmdTagSearch")))
+            Assert.Contains("R&D ""<2>""", recent.Descendants().Select(Function(e) CStr(e.Attribute("label"))))
+            Dim buckets = XDocument.Parse(addin.OnGetContent(TestHost.Control("btnETGotoBucket")))
+            Dim labels = buckets.Descendants().Select(Function(e) CStr(e.Attribute("label"))).ToList()
+            Assert.Contains("Bills & ""Tax""", labels)
+            Assert.Contains(strDefaultINTag & "<Clients>", labels)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
+    ' From Outlook 2010 the explorer has no add-in toolbar; its settings routine leaves it at that.
+    <Fact>
+    Public Sub ToolbarSettingsWithoutToolbarFromOutlook2010()
+        Ui.Reset()
+        TestHost.Start()
+        Try
+            For Each w As clsExplWrap In g_colExplWrap
+                w.SetToolbarUserSettings()
+            Next
+            Assert.Equal(1, g_colExplWrap.Count)
+        Finally
+            TestHost.StopAddin()
+        End Try
+    End Sub
+
     ' Buy, Help, the trial screen's Order Online and About's home-page link hand their address to the system opener
     ' (a recording xdg-open put first on PATH), and the program goes on.
     <Fact>
