@@ -461,21 +461,15 @@ L1:
     End Sub
 
     Public Function cmdRibbonTest_GetSupertip(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
-        Dim strSupertip As String
-        strSupertip = "This is a tip"
-        Return strSupertip
+        Return "This is a tip"
     End Function
 
     Public Function cmdHelp_GetSupertip(ByVal Control As Microsoft.Office.Core.IRibbonControl) As String
-        Dim strSupertip As String
-        strSupertip = g_AppTitle & " Help"
-        Return strSupertip
+        Return g_AppTitle & " Help"
     End Function
 
     Public Function cmdRibbonTest_GetLabel(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
-        Dim strLabel As String
-        strLabel = "Test Ribbon abc"
-        Return strLabel
+        Return "Test Ribbon abc"
     End Function
 
     Public Function cmdRibbonTest_GetVisible(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
@@ -508,8 +502,7 @@ L1:
 #Region "Outlook Code"
 
     Private Function VerifyOLVer() As Boolean
-        Dim blnReturned As Boolean = True
-        Return blnReturned
+        Return True
     End Function
 
     ''' <summary>
@@ -833,14 +826,14 @@ L1:
     ''' add-in. An empty selection throws, and the message box shows the error.
     ''' </summary>
     Private Sub m_objOutlook_ItemContextMenuDisplay(ByVal CommandBar As Microsoft.Office.Core.CommandBar, ByVal Selection As Microsoft.Office.Interop.Outlook.Selection) Handles m_objOutlook.ItemContextMenuDisplay
-        Dim intBottom As Integer = 1
+        Dim intTop As Integer = 1
 
         Try
             If Selection.Item(1).Class = Outlook.OlObjectClass.olMail Then
 
                 If Not golApp.ActiveExplorer.CurrentFolder.EntryID.ToString.Equals(golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox).EntryID.ToString) Then
 
-                    oExpRightClick_ETTags = CommandBar.Controls.Add(MsoControlType.msoControlButton, , , intBottom)
+                    oExpRightClick_ETTags = CommandBar.Controls.Add(MsoControlType.msoControlButton, , , intTop)
 
                     With oExpRightClick_ETTags
                         .Style = MsoButtonStyle.msoButtonIconAndCaption
@@ -937,19 +930,19 @@ L1:
     Public Function cmdIEmailTagOneClick_Label(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
         Dim strLabel As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim blnDisplaySuggestionCopy As Boolean
-        Dim strDisplaySuggestionFolder As String
-        Dim strDisplaySuggestionFolderConcat As String
+        Dim strFolderType As String
+        Dim blnFound As Boolean
+        Dim strFolderID As String
+        Dim strStoreID As String
 
         If golApp.ActiveInspector Is Nothing = False Then 'ActiveInspector
             oMail = DirectCast(golApp.ActiveInspector.CurrentItem, Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            blnDisplaySuggestionCopy = False
-            strDisplaySuggestionFolder = ""
-            strDisplaySuggestionFolderConcat = ""
+            strFolderType = ""
+            blnFound = False
+            strFolderID = ""
+            strStoreID = ""
 
-            OneClickRefresh(oMail, strLabel, strDisplaySuggestionEmail, blnDisplaySuggestionCopy, strDisplaySuggestionFolder, strDisplaySuggestionFolderConcat)
+            OneClickRefresh(oMail, strLabel, strFolderType, blnFound, strFolderID, strStoreID)
             Return strLabel
         Else
             Return "No Suggestion"
@@ -958,24 +951,24 @@ L1:
     End Function
 
     ''' <summary>
-    ''' Only the third argument of OnClickRefresh is read here.
+    ''' Only the third argument of OneClickRefresh is read here.
     ''' </summary>
     Public Function cmdIEmailTagOneClick_GetSupertip(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
         Dim strSupertip As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim blnDisplaySuggestionCopy As Boolean
-        Dim strDisplaySuggestionFolder As String
-        Dim strDisplaySuggestionFolderConcat As String
+        Dim strCategories As String
+        Dim blnFound As Boolean
+        Dim strFolderID As String
+        Dim strStoreID As String
 
         If golApp.ActiveInspector Is Nothing = False Then  'ActiveInspector
             oMail = DirectCast(golApp.ActiveInspector.CurrentItem, Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            blnDisplaySuggestionCopy = False
-            strDisplaySuggestionFolder = ""
-            strDisplaySuggestionFolderConcat = ""
+            strCategories = ""
+            blnFound = False
+            strFolderID = ""
+            strStoreID = ""
 
-            OneClickRefresh(oMail, strDisplaySuggestionEmail, strSupertip, blnDisplaySuggestionCopy, strDisplaySuggestionFolder, strDisplaySuggestionFolderConcat)
+            OneClickRefresh(oMail, strCategories, strSupertip, blnFound, strFolderID, strStoreID)
             Return strSupertip
         Else
             Return ""
@@ -987,22 +980,22 @@ L1:
     ''' Only the fourth argument, the Boolean, is read here.
     ''' </summary>
     Public Function cmdIEmailTagOneClick_GetSupertipGetEnabled(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
-        Dim blnBoolean As Boolean
-        Dim strSupertip As String
+        Dim blnFound As Boolean
+        Dim strStoreID As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim strDisplaySuggestionFolder As String
-        Dim strDisplaySuggestionFolderConcat As String
+        Dim strCategories As String
+        Dim strFolderID As String
+        Dim strFolderType As String
 
         If golApp.ActiveInspector Is Nothing = False Then  'ActiveInspector
             oMail = DirectCast(golApp.ActiveInspector.CurrentItem, Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            strSupertip = ""
-            strDisplaySuggestionFolder = ""
-            strDisplaySuggestionFolderConcat = ""
+            strCategories = ""
+            strStoreID = ""
+            strFolderID = ""
+            strFolderType = ""
 
-            OneClickRefresh(oMail, strDisplaySuggestionEmail, strDisplaySuggestionFolderConcat, blnBoolean, strDisplaySuggestionFolder, strSupertip)
-            Return blnBoolean
+            OneClickRefresh(oMail, strCategories, strFolderType, blnFound, strFolderID, strStoreID)
+            Return blnFound
         Else
             Return False
         End If
@@ -1023,21 +1016,21 @@ L1:
     Public Function cmdEmailTagOneClick_Label(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
         Dim strLabel As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim blnDisplaySuggestionCopy As Boolean
-        Dim strDisplaySuggestionFolder As String
-        Dim strDisplaySuggestionFolderConcat As String
+        Dim strFolderType As String
+        Dim blnFound As Boolean
+        Dim strFolderID As String
+        Dim strStoreID As String
 
         Try
-            Dim entryIDNow As Outlook.MAPIFolder
+            Dim oOutboxFolder As Outlook.MAPIFolder
 
-            entryIDNow = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
+            oOutboxFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
 
-            If entryIDNow.EntryID.ToString.Equals(golApp.ActiveExplorer _
+            If oOutboxFolder.EntryID.ToString.Equals(golApp.ActiveExplorer _
                                                         .CurrentFolder.EntryID.ToString) Then
                 Return "No Suggestion"
             End If
-            entryIDNow = Nothing
+            oOutboxFolder = Nothing
 
         Catch exErr As Exception
             Return "No Suggestion"
@@ -1045,13 +1038,13 @@ L1:
 
         Try
             oMail = DirectCast(golApp.ActiveExplorer.Selection.Item(1), Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            blnDisplaySuggestionCopy = False
-            strDisplaySuggestionFolder = ""
-            strDisplaySuggestionFolderConcat = ""
+            strFolderType = ""
+            blnFound = False
+            strFolderID = ""
+            strStoreID = ""
 
-            OneClickRefresh(oMail, strLabel, strDisplaySuggestionEmail, blnDisplaySuggestionCopy, strDisplaySuggestionFolder,
-                            strDisplaySuggestionFolderConcat)
+            OneClickRefresh(oMail, strLabel, strFolderType, blnFound, strFolderID,
+                            strStoreID)
             Return strLabel
 
         Catch exErr As Exception
@@ -1063,21 +1056,21 @@ L1:
     Public Function cmdEmailTagOneClick_GetSupertip(ByVal control As Microsoft.Office.Core.IRibbonControl) As String
         Dim strSupertip As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim blnDisplaySuggestionCopy As Boolean
-        Dim strDisplaySuggestionFolder As String
-        Dim strDisplaySuggestionFolderConcat As String
+        Dim strCategories As String
+        Dim blnFound As Boolean
+        Dim strFolderID As String
+        Dim strStoreID As String
 
         Try
-            Dim entryIDNow As Outlook.MAPIFolder
+            Dim oOutboxFolder As Outlook.MAPIFolder
 
-            entryIDNow = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
+            oOutboxFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
 
-            If entryIDNow.EntryID.ToString.Equals(golApp.ActiveExplorer _
+            If oOutboxFolder.EntryID.ToString.Equals(golApp.ActiveExplorer _
                                                         .CurrentFolder.EntryID.ToString) Then
                 Return "No Suggestion"
             End If
-            entryIDNow = Nothing
+            oOutboxFolder = Nothing
 
         Catch exErr As Exception
             Return "No Suggestion"
@@ -1085,13 +1078,13 @@ L1:
 
         Try
             oMail = DirectCast(golApp.ActiveExplorer.Selection.Item(1), Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            blnDisplaySuggestionCopy = False
-            strDisplaySuggestionFolder = ""
-            strDisplaySuggestionFolderConcat = ""
+            strCategories = ""
+            blnFound = False
+            strFolderID = ""
+            strStoreID = ""
 
-            OneClickRefresh(oMail, strDisplaySuggestionEmail, strSupertip, blnDisplaySuggestionCopy,
-                            strDisplaySuggestionFolder, strDisplaySuggestionFolderConcat)
+            OneClickRefresh(oMail, strCategories, strSupertip, blnFound,
+                            strFolderID, strStoreID)
             Return strSupertip
 
         Catch exErr As Exception
@@ -1104,32 +1097,32 @@ L1:
     ''' As in the inspector version, only the fourth argument, the Boolean, is read.
     ''' </summary>
     Public Function cmdEmailTagOneClick_GetSupertipGetEnabled(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
-        Dim blnBoolean As Boolean
-        Dim strSupertip As String
+        Dim blnFound As Boolean
+        Dim strStoreID As String
         Dim oMail As Outlook.MailItem
-        Dim strDisplaySuggestionEmail As String
-        Dim strDisplaySuggestionCopy As String
-        Dim strDisplaySuggestionFolder As String
+        Dim strCategories As String
+        Dim strFolderType As String
+        Dim strFolderID As String
 
         Try
-            Dim entryIDNow As Outlook.MAPIFolder
+            Dim oOutboxFolder As Outlook.MAPIFolder
 
-            entryIDNow = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
+            oOutboxFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
 
-            If entryIDNow.EntryID.ToString.Equals(golApp.ActiveExplorer _
+            If oOutboxFolder.EntryID.ToString.Equals(golApp.ActiveExplorer _
                                                         .CurrentFolder.EntryID.ToString) Then
                 Return False
             End If
-            entryIDNow = Nothing
+            oOutboxFolder = Nothing
 
             oMail = DirectCast(golApp.ActiveExplorer.Selection.Item(1), Outlook.MailItem)
-            strDisplaySuggestionEmail = ""
-            strDisplaySuggestionCopy = ""
-            strSupertip = ""
-            strDisplaySuggestionFolder = ""
+            strCategories = ""
+            strFolderType = ""
+            strStoreID = ""
+            strFolderID = ""
 
-            OneClickRefresh(oMail, strDisplaySuggestionEmail, strDisplaySuggestionCopy, blnBoolean, strDisplaySuggestionFolder, strSupertip)
-            Return blnBoolean
+            OneClickRefresh(oMail, strCategories, strFolderType, blnFound, strFolderID, strStoreID)
+            Return blnFound
 
         Catch exErr As Exception
             Return False
@@ -1538,16 +1531,16 @@ L1:
     Public Function cmdEmailTags_GetEnabled(ByVal control As Microsoft.Office.Core.IRibbonControl) As Boolean
         '''Disabled when outbox is selected by the user for EmailTags.
         Try
-            Dim entryIDNow As Outlook.MAPIFolder
+            Dim oOutboxFolder As Outlook.MAPIFolder
 
-            entryIDNow = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
+            oOutboxFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
 
-            If entryIDNow.EntryID.ToString.Equals(golApp.ActiveExplorer _
+            If oOutboxFolder.EntryID.ToString.Equals(golApp.ActiveExplorer _
                                                     .CurrentFolder.EntryID.ToString) Then
                 Return False
             End If
 
-            entryIDNow = Nothing
+            oOutboxFolder = Nothing
 
             Return True
 
@@ -1793,16 +1786,16 @@ L1:
         Dim strSender As String = ""
 
         Try
-            Dim entryIDNow As Outlook.MAPIFolder
+            Dim oOutboxFolder As Outlook.MAPIFolder
 
-            entryIDNow = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
+            oOutboxFolder = golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox)
 
-            If entryIDNow.EntryID.ToString.Equals(golApp.ActiveExplorer _
+            If oOutboxFolder.EntryID.ToString.Equals(golApp.ActiveExplorer _
                                                         .CurrentFolder.EntryID.ToString) Then
                 g_clsSuggestions.FindAll_Reset()
                 Return "No Suggestions"
             End If
-            entryIDNow = Nothing
+            oOutboxFolder = Nothing
 
             Try
                 'check that the selected item is an email.

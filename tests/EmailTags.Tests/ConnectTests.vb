@@ -3,7 +3,7 @@ Imports Office = Microsoft.Office.Core
 Imports EmailTags
 
 ''' <summary>
-''' Start-up (J0), the ribbon XML a host reads, and the Outlook 2007 toolbar path.
+''' Start-up, the ribbon XML a host reads, and the Outlook 2007 toolbar path.
 ''' </summary>
 Public Class ConnectTests
 

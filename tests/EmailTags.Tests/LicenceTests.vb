@@ -3,8 +3,8 @@ Imports Office = Microsoft.Office.Core
 Imports EmailTags
 
 ''' <summary>
-''' Trial screen at start-up (J14), register (J15), about (J17) and the first-run tour with the
-''' default "Email Archive" bucket (J12).
+''' Trial screen at start-up, register, about and the first-run tour with the
+''' default "Email Archive" bucket.
 ''' </summary>
 Public Class LicenceTests
 

@@ -2,8 +2,8 @@ Imports Microsoft.Office.Interop
 Imports EmailTags
 
 ''' <summary>
-''' Search by tag (J6), Goto Bucket (J7), adding a bucket (J8), the tag list (J9) and the sync with
-''' Outlook's categories (J10), through the add-in's ribbon callbacks and the forms' own buttons.
+''' Search by tag, Goto Bucket, adding a bucket, the tag list and the sync with
+''' Outlook's categories, through the add-in's ribbon callbacks and the forms' own buttons.
 ''' </summary>
 Public Class SearchTagListTests
 

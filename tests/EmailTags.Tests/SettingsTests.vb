@@ -2,7 +2,7 @@ Imports Microsoft.Office.Interop
 Imports EmailTags
 
 ''' <summary>
-''' The Settings dialog (J11) through Connect's settings callback.
+''' The Settings dialog through Connect's settings callback.
 ''' </summary>
 Public Class SettingsTests
 

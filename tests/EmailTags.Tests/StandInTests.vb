@@ -2,8 +2,8 @@ Imports Microsoft.Office.Interop
 Imports EmailTags
 
 ''' <summary>
-''' Jobs whose result rests on a rule of the stand-in Outlook: the category search filter (J6, one click on a
-''' recent tag) and Send (J4: the send prompt's Cancel, Sent Items, delivery to the store's own address).
+''' Jobs whose result rests on a rule of the stand-in Outlook: the category search filter (one click on a
+''' recent tag) and Send (the send prompt's Cancel, Sent Items, delivery to the store's own address).
 ''' </summary>
 Public Class StandInTests
 

@@ -1,6 +1,6 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
-''' <summary>Contact support (J19), the new-mail balloon (J13) and the system details.</summary>
+''' <summary>Contact support, the new-mail balloon and the system details.</summary>
 Public Class SupportTests
 
     <Fact>

@@ -2,7 +2,7 @@ Imports Microsoft.Office.Interop
 Imports EmailTags
 
 ''' <summary>
-''' Tagging and filing (J1-J5) through the add-in's ribbon callbacks and frmTagEmail's own buttons.
+''' Tagging and filing through the add-in's ribbon callbacks and frmTagEmail's own buttons.
 ''' </summary>
 Public Class TaggingTests
 

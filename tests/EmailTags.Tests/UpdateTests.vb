@@ -1,7 +1,7 @@
 Imports EmailTags
 
 ''' <summary>
-''' Check for updates (J18) against the stand-in update server (stubs/UpdateServer), which each test starts on a
+''' Check for updates against the stand-in update server (stubs/UpdateServer), which each test starts on a
 ''' free local port and stops again; the add-in's "UpdateServer" setting points at it.
 ''' </summary>
 Public Class UpdateTests
