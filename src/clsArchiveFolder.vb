@@ -47,16 +47,16 @@ Public Class clsArchiveFolder
     Private Function GetEmail(ByVal EmailSubject As String) As Outlook.MailItem
         Dim objProgSettingsFolder As Outlook.MAPIFolder
         Dim objEmail As Outlook.MailItem = Nothing
-        Dim mCtr As Integer, intTotal As Integer
+        Dim i As Integer, intTotal As Integer
         objProgSettingsFolder = Nothing
         Try
             objProgSettingsFolder = CreateProgSettingsFolder()
             If Not objProgSettingsFolder Is Nothing Then
                 ' Outlook Items is 1-based. The first item whose subject matches wins, and under
                 ' Option Compare Text the match ignores case.
-                For mCtr = 1 To objProgSettingsFolder.Items.Count
-                    If objProgSettingsFolder.Items.Item(mCtr).Subject = EmailSubject Then
-                        objEmail = objProgSettingsFolder.Items.Item(mCtr)
+                For i = 1 To objProgSettingsFolder.Items.Count
+                    If objProgSettingsFolder.Items.Item(i).Subject = EmailSubject Then
+                        objEmail = objProgSettingsFolder.Items.Item(i)
                         Exit For
                     End If
                 Next
@@ -140,7 +140,7 @@ Public Class clsArchiveFolder
     '7-26-2007
     Private Function CreateENAppDataPath() As String
         Dim strEnhancedPath As String = ""
-        Dim strFuncName As String = ""
+        Dim strAppDataPath As String = ""
         Try
             strEnhancedPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & ""
             ' Adds a separator only when the path lacks one. An empty string is returned if the
@@ -153,12 +153,12 @@ Public Class clsArchiveFolder
             If Not IO.Directory.Exists(strEnhancedPath) Then
                 IO.Directory.CreateDirectory(strEnhancedPath)
             End If
-            strFuncName = strEnhancedPath
+            strAppDataPath = strEnhancedPath
         Catch ex As Exception
             Err.Clear()
-            strFuncName = ""
+            strAppDataPath = ""
         End Try
-        Return strFuncName
+        Return strAppDataPath
     End Function
     '7-26-2007
     Public Sub Add()

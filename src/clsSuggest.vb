@@ -110,7 +110,7 @@ Public Class clsSuggest
 
         Try
             'Create the suggestions table and save it
-            Dim mDS As New DataSet
+            Dim ds As New DataSet
             Dim dtTable As New DataTable(mTableName)
 
             dtTable.Columns.Add("strEmailAddress", System.Type.GetType("System.String"))
@@ -119,12 +119,12 @@ Public Class clsSuggest
             dtTable.Columns.Add("strFolderID", System.Type.GetType("System.String"))
             dtTable.Columns.Add("strStoreID", System.Type.GetType("System.String"))
             dtTable.Columns.Add("dtmLastUsed", System.Type.GetType("System.DateTime"))
-            mDS.Tables.Add(dtTable)
+            ds.Tables.Add(dtTable)
 
-            SaveEmail(mDS.Tables(mTableName))
+            SaveEmail(ds.Tables(mTableName))
 
             dtTable = Nothing
-            mDS = Nothing
+            ds = Nothing
             
 
             Return True

@@ -54,14 +54,14 @@ Public Class clsTags
         ' Email Tags within Sub-Folder. If not found, returns nothing
         Dim lxMailItem As Outlook.MailItem = Nothing
         Dim myProgSettingsFolder As Outlook.MAPIFolder = Nothing
-        Dim lngIndex As Integer
+        Dim intIndex As Integer
 
         Try
             myProgSettingsFolder = CreateProgSettingsFolder()
             If myProgSettingsFolder IsNot Nothing Then
-                For lngIndex = 1 To myProgSettingsFolder.Items.Count
-                    If myProgSettingsFolder.Items(lngIndex).Subject = EmailSubject Then
-                        lxMailItem = myProgSettingsFolder.Items(lngIndex)
+                For intIndex = 1 To myProgSettingsFolder.Items.Count
+                    If myProgSettingsFolder.Items(intIndex).Subject = EmailSubject Then
+                        lxMailItem = myProgSettingsFolder.Items(intIndex)
                         Exit For
                     End If
                 Next

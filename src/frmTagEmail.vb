@@ -601,7 +601,7 @@ Public Class frmTagEmail
         Dim dtmStart As Date = Date.Now
         Dim strEmailAddress As String = ""
         Dim strFilter As String = ""
-        Dim iRecent As Integer = 1
+        Dim y As Integer = 1
 
         Try
 
@@ -620,7 +620,7 @@ Public Class frmTagEmail
 
                 ' The sender- or recipient-specific section is placed first. The unfiltered recent
                 ' list then follows below the "Recently used tags:" header.
-                If Not strFilter.Equals("") Then iRecent = LoadResentlyUsedSearch(strFilter, iRecent)
+                If Not strFilter.Equals("") Then y = LoadResentlyUsedSearch(strFilter, y)
                 ' The filter is kept so that switching back from Show All Tags rebuilds the same
                 ' section.
                 strFilterUsed = strFilter
@@ -633,12 +633,12 @@ Public Class frmTagEmail
             _Label.BackColor = Color.LightGray
             pnlRecentlyUsed.Controls.Add(_Label)
             _Label.Width = _Label.PreferredWidth
-            _Label.Location = New System.Drawing.Point(0, iRecent)
+            _Label.Location = New System.Drawing.Point(0, y)
             _Label.AutoSize = False
             _Label.Height = _Label.PreferredHeight
             _Label.Width = pnlRecentlyUsed.Width - 20
-            iRecent = iRecent + _Label.ClientSize.Height + 2
-            LoadResentlyUsedSearch("", iRecent)
+            y = y + _Label.ClientSize.Height + 2
+            LoadResentlyUsedSearch("", y)
             _Label.Width = pnlRecentlyUsed.Width - 20
 
 
@@ -722,8 +722,8 @@ Public Class frmTagEmail
                                 lnklblTemp.Text = "(All)"
                                 lnklblTemp.Links.Add(0, Len(lnklblTemp.Text), strCat)
                             Else
-                                lnklblTemp.Text = strSplitArr(j).ToString().Trim()
-                                lnklblTemp.Links.Add(0, Len(lnklblTemp.Text), strSplitArr(j).ToString().Trim())
+                                lnklblTemp.Text = strSplitArr(j).Trim()
+                                lnklblTemp.Links.Add(0, Len(lnklblTemp.Text), strSplitArr(j).Trim())
                             End If
 
 
@@ -773,7 +773,7 @@ NextRow:
 
             strCategory = e.Link.LinkData
 
-            strSplitArray = Split(txtTag1.Text.ToString, strDelimeter)
+            strSplitArray = Split(txtTag1.Text, strDelimeter)
 
             If strCategory.Contains(strDelimeter) Then
 
@@ -791,9 +791,9 @@ NextRow:
                         ' Append rule: empty text takes the tag as it is. Text ending in "," gets
                         ' the tag added directly. Otherwise a comma is inserted first. For
                         ' example, "a" plus "b" gives "a,b", and "a," plus "b" also gives "a,b".
-                        txtTag1.Text = IIf(txtTag1.Text.Trim.Equals(""), strCat, IIf(txtTag1.Text.ToString.EndsWith(","), txtTag1.Text.Trim & strCat, txtTag1.Text.Trim & strDelimeter & strCat))
+                        txtTag1.Text = IIf(txtTag1.Text.Trim.Equals(""), strCat, IIf(txtTag1.Text.EndsWith(","), txtTag1.Text.Trim & strCat, txtTag1.Text.Trim & strDelimeter & strCat))
 
-                        strSplitArray = Split(txtTag1.Text.ToString, strDelimeter)
+                        strSplitArray = Split(txtTag1.Text, strDelimeter)
 
                     End If
                 Next
@@ -804,7 +804,7 @@ NextRow:
                 If Array.IndexOf(strSplitArray, strCategory) < 0 Then
 
                     ' If Text is already ending in a comma then Text.Trim & strCategory else,  Text.Trim & "," & strCategory
-                    txtTag1.Text = IIf(txtTag1.Text.Trim.Equals(""), strCategory, IIf(txtTag1.Text.ToString.EndsWith(","), txtTag1.Text.Trim & strCategory, txtTag1.Text.Trim & strDelimeter & strCategory))
+                    txtTag1.Text = IIf(txtTag1.Text.Trim.Equals(""), strCategory, IIf(txtTag1.Text.EndsWith(","), txtTag1.Text.Trim & strCategory, txtTag1.Text.Trim & strDelimeter & strCategory))
 
                 End If
 
@@ -878,16 +878,12 @@ NextRow:
 
     Public Sub TagsShiftAfterDel(ByVal boolShiftCursor As Boolean)
 
-        Dim strCategories As String
-
         'Instead of calling CategoriesLoad directly, this sub is used to track
         'or pre-process something before calling CategoriesLoad
 
-        strCategories = CategoriesString()
-
         ' The box is reloaded from its own text with auto-suggest off, so a user edit is never
         ' replaced by a suggestion.
-        CategoriesLoad(strCategories, False, boolShiftCursor)
+        CategoriesLoad(CategoriesString(), False, boolShiftCursor)
 
     End Sub
 

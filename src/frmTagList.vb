@@ -101,14 +101,14 @@ Public Class frmTagList
     End Sub
 
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
-        Dim tmp As frmAddNewTag
+        Dim frmNewTag As frmAddNewTag
         Dim olCategories As Outlook.Categories
 
         Try
-            tmp = New frmAddNewTag
+            frmNewTag = New frmAddNewTag
 
-            If tmp.ShowDialog = Windows.Forms.DialogResult.OK Then
-                g_clsTags.Tag = tmp.txtNewTag.Text
+            If frmNewTag.ShowDialog = Windows.Forms.DialogResult.OK Then
+                g_clsTags.Tag = frmNewTag.txtNewTag.Text
                 g_clsTags.LastUsed = Now
 
                 g_clsTags.Upate()
@@ -119,7 +119,7 @@ Public Class frmTagList
                     Try
                         ' Any failure to add the Outlook category is ignored. The tag is already
                         ' saved in the list.
-                        olCategories.Add(tmp.txtNewTag.Text, Outlook.OlCategoryColor.olCategoryColorNone)
+                        olCategories.Add(frmNewTag.txtNewTag.Text, Outlook.OlCategoryColor.olCategoryColorNone)
                     Catch ex As Exception
                         Err.Clear()
                     Finally
@@ -138,7 +138,7 @@ Public Class frmTagList
                     For Each dgRow As DataGridViewRow In dgTags.Rows
 
                         ' Option Compare Text makes this match case-insensitive.
-                        If dgRow.Cells(0).Value.ToString() = tmp.txtNewTag.Text Then
+                        If dgRow.Cells(0).Value.ToString() = frmNewTag.txtNewTag.Text Then
                             dgTags.ClearSelection()
                             dgTags.CurrentCell = dgTags.Rows(dgRow.Index).Cells(0)
                             dgRow.Selected = True
@@ -154,28 +154,28 @@ Public Class frmTagList
             End If
 
             ' Reached only when nothing above threw.
-            tmp.Close()
+            frmNewTag.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-            If Not tmp Is Nothing Then tmp.Dispose()
-            tmp = Nothing
+            If Not frmNewTag Is Nothing Then frmNewTag.Dispose()
+            frmNewTag = Nothing
         End Try
 
     End Sub
 
     Private Sub cmdLoadMasterCategories_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadMasterCategories.Click
-        Dim tmp As frmCategoryTagConfirm = New frmCategoryTagConfirm
+        Dim frmConfirm As frmCategoryTagConfirm = New frmCategoryTagConfirm
 
         Try
-            tmp.ShowDialog()
+            frmConfirm.ShowDialog()
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-            tmp.Dispose()
-            tmp = Nothing
+            frmConfirm.Dispose()
+            frmConfirm = Nothing
         End Try
     End Sub
 
