@@ -175,12 +175,12 @@ Module GetCommAddinsOSList
 
             ' These are names only, not full paths, so callers prepend the parent path. A key with
             ' no subkeys gives an empty array whose UBound is -1.
-            Dim numEntries = objAddins.GetSubKeyNames()
+            Dim subKeyNames = objAddins.GetSubKeyNames()
 
             ' ==== Finished with that key.
             objAddins.Close()
 
-            Return numEntries
+            Return subKeyNames
 
         Catch ex As Exception
 
@@ -359,7 +359,7 @@ Module GetCommAddinsOSList
     Public Function AddinsGetList() As String
         ' Plain-text listing of current-user add-ins first, then machine add-ins, each with its
         ' ID, name and load behavior.
-        Dim MyArr(1, 0) As String
+        Dim currentKeyInfo(1, 0) As String
         Dim numSubKeys As Long
         Dim i As Long
         Dim ResultString As String
@@ -389,7 +389,7 @@ Module GetCommAddinsOSList
         If localMachineKeys Is Nothing Then localMachineKeys = New String() {}
 
         ' ==== If there are no addins installed exit with a blank.
-        currentuserUpper = UBound(currentUserKeys)
+        currentUserUpper = UBound(currentUserKeys)
         ' The number of add-ins to walk is both counts, each upper bound plus one. Example: three
         ' current-user keys (upper bound 2) and two machine keys (upper bound 1) give 2 + 1 + 2 =
         ' 5 passes.
@@ -397,13 +397,13 @@ Module GetCommAddinsOSList
 
         For i = 0 To numSubKeys - 1
             ' Cleared on each pass so values from the previous add-in do not carry over.
-            ReDim MyArr(1, 0)
+            ReDim currentKeyInfo(1, 0)
 
             ' Current-user keys are indexed by i while i is within their upper bound. After that,
             ' machine keys are taken in order through localMachineCount, which starts at zero.
             If i <= currentUserUpper Then
                 tempString = "Software\Microsoft\Office\Outlook\Addins\" & currentUserKeys(i)
-                Call GetKeyInfo_Modified(HKEY_CURRENT_USER, tempString, MyArr)
+                Call GetKeyInfo_Modified(HKEY_CURRENT_USER, tempString, currentKeyInfo)
                 ' The section header is written once, before the first current-user entry.
                 If i = 0 Then
                     ResultString = ResultString & "List of Current User Add-ins:" & vbNewLine & "----------------------------------------------------------" & vbNewLine
@@ -411,7 +411,7 @@ Module GetCommAddinsOSList
                 ResultString = ResultString & "Addin ID: " & currentUserKeys(i) & vbNewLine
             Else
                 tempString = "SOFTWARE\Microsoft\Office\Outlook\Addins\" & localMachineKeys(localMachineCount)
-                Call GetKeyInfo_Modified(HKEY_LOCAL_MACHINE, tempString, MyArr)
+                Call GetKeyInfo_Modified(HKEY_LOCAL_MACHINE, tempString, currentKeyInfo)
                 ' The machine header is written once, before the first machine entry.
                 If localMachineCount = 0 Then
                     ResultString = ResultString & vbNewLine & "List of Local Machine Add-ins:" & vbNewLine & "----------------------------------------------------------" & vbNewLine
@@ -423,15 +423,15 @@ Module GetCommAddinsOSList
             ' ==== Find the name of the addin
             ' ==== Have to deal with some blanks, even though
             ' ==== that shouldn't happen.
-            With MyArr
+            With currentKeyInfo
                 ' Row 0 holds value names and row 1 their data. Option Compare Text makes these
                 ' name tests ignore case.
-                For innerLoop = LBound(MyArr, 2) To UBound(MyArr, 2)
-                    If Not Trim(MyArr(0, innerLoop)) = "" Then
-                        If MyArr(0, innerLoop) = "FriendlyName" Then
-                            ResultString = ResultString & "Name: " & MyArr(1, innerLoop) & vbNewLine
-                        ElseIf MyArr(0, innerLoop) = "LoadBehavior" Then
-                            ResultString = ResultString & "Load Behavior: " & MyArr(1, innerLoop) & vbNewLine
+                For innerLoop = LBound(currentKeyInfo, 2) To UBound(currentKeyInfo, 2)
+                    If Not Trim(currentKeyInfo(0, innerLoop)) = "" Then
+                        If currentKeyInfo(0, innerLoop) = "FriendlyName" Then
+                            ResultString = ResultString & "Name: " & currentKeyInfo(1, innerLoop) & vbNewLine
+                        ElseIf currentKeyInfo(0, innerLoop) = "LoadBehavior" Then
+                            ResultString = ResultString & "Load Behavior: " & currentKeyInfo(1, innerLoop) & vbNewLine
                         End If
                     End If
                 Next
@@ -477,12 +477,10 @@ out:
         ' A missing current-user key gives Nothing and is listed as no add-ins.
         If currentUserKeys Is Nothing Then currentUserKeys = New String() {}
 
-        Dim numEntries = UBound(currentuserKeys)
-
         ' ==== If there are no addins installed exit with a blank.
         ' ==== The localMachine keys may or may not be populated.
-        currentuserUpper = numEntries
-        If localmachinekeys Is Nothing = True Then
+        currentUserUpper = UBound(currentUserKeys)
+        If localMachineKeys Is Nothing = True Then
             numSubKeys = currentUserUpper + 1
         Else
             ' Same count rule as the plain-text list: each upper bound plus one.
@@ -500,7 +498,7 @@ out:
                 currentUser = True
 
                 ' ==== Load the key information array
-                tempKeyString = "Software\Microsoft\Office\Outlook\Addins\" & CurrentUserKeys(i)
+                tempKeyString = "Software\Microsoft\Office\Outlook\Addins\" & currentUserKeys(i)
                 ' A False result jumps to the exit and drops every row built so far.
                 If Not GetKeyInfo_Modified(HKEY_CURRENT_USER _
                     , tempKeyString _
@@ -509,7 +507,7 @@ out:
 
                 ' ==== Get the information out of the return array
                 ' ==== Keep the addin ID first
-                tempIDL = CurrentUserKeys(i)
+                tempIDL = currentUserKeys(i)
             Else
                 If localMachineKeys Is Nothing = True Then
                     GoTo out
@@ -518,14 +516,14 @@ out:
                 currentUser = False
 
                 ' ==== Load the key information array
-                tempKeyString = "SOFTWARE\Microsoft\Office\Outlook\Addins\" & LocalMachineKeys(localMachineCount)
+                tempKeyString = "SOFTWARE\Microsoft\Office\Outlook\Addins\" & localMachineKeys(localMachineCount)
                 If Not GetKeyInfo_Modified(HKEY_LOCAL_MACHINE _
                     , tempKeyString _
                     , currentKeyInfo) Then GoTo out
 
                 ' ==== Get the information out of the return array
                 ' ==== Keep the addin ID first
-                tempIDL = LocalMachineKeys(localMachineCount)
+                tempIDL = localMachineKeys(localMachineCount)
 
                 localMachineCount = localMachineCount + 1
 
@@ -547,13 +545,13 @@ out:
             End With
 
             If currentUser Then
-                ResultStringCU = resultStringCU & "<tr>" & vbNewLine & _
+                ResultStringCU = ResultStringCU & "<tr>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempNameL & "</font></td>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempIDL & "</font></td>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempBehaviorL & "</font></td>" & vbNewLine & _
                      "</tr>" & vbNewLine
             Else
-                ResultStringLM = resultStringLM & "<tr>" & vbNewLine & _
+                ResultStringLM = ResultStringLM & "<tr>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempNameL & "</font></td>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempIDL & "</font></td>" & vbNewLine & _
                      vbTab & "<td><font face=""Calibri"" style=""font-size: 11pt"">" & tempBehaviorL & "</font></td>" & vbNewLine & _
@@ -571,7 +569,7 @@ out:
 
         ' The result is current-user rows, then the marker, then machine rows. The failure path
         ' returns the marker too, padded with spaces, so it is present in every return.
-        Return CStr(ResultStringCU & "EN9876543210EN" & ResultStringLM)
+        Return ResultStringCU & "EN9876543210EN" & ResultStringLM
 
 out:
 

@@ -151,11 +151,11 @@ Public Class TextBoxSpecial
         ' Without g_clsTags, no suggestions are set up and txtAutoComplete1 stays Nothing.
         If g_clsTags Is Nothing Then Return
         Try
-            Dim y As New DataView
-            y = g_clsTags.DataTable.DefaultView
-            y.Sort = "strTag Asc"
-            For i As Integer = 0 To y.Count - 1
-                strtags.Add(y.Item(i)("strTag").ToString)
+            Dim dvTags As New DataView
+            dvTags = g_clsTags.DataTable.DefaultView
+            dvTags.Sort = "strTag Asc"
+            For i As Integer = 0 To dvTags.Count - 1
+                strtags.Add(dvTags.Item(i)("strTag").ToString)
             Next
 
         Catch ex As Exception

@@ -60,7 +60,7 @@ Public Class TextBoxWithAdvAutoComplete
 
             If e.KeyCode = Keys.Escape Then
                 e.Handled = True
-                mtxtBox.SelectionStart = mtxtBox.Text.ToString.Length
+                mtxtBox.SelectionStart = mtxtBox.Text.Length
             End If
 
         End If
@@ -77,7 +77,7 @@ Public Class TextBoxWithAdvAutoComplete
         End If
 
         ' A trailing delimiter ends the current tag, so the list closes.
-        If mtxtBox.Text.ToString.TrimEnd.EndsWith(strDelimeter) Then
+        If mtxtBox.Text.TrimEnd.EndsWith(strDelimeter) Then
             mlstSuggestions.Visible = False
             RaiseEvent ListDown(False)
         Else
@@ -113,15 +113,15 @@ Public Class TextBoxWithAdvAutoComplete
                 Else
 
                     Try
-                        Dim sa() As String
-                        sa = Array.FindAll(mSuggestions, AddressOf Me.FindMatches) 'override substring match to a beginswith match
+                        Dim arrMatches() As String
+                        arrMatches = Array.FindAll(mSuggestions, AddressOf Me.FindMatches) 'override substring match to a beginswith match
 
-                        If sa.Length = 0 Then
+                        If arrMatches.Length = 0 Then
                             mlstSuggestions.Visible = False
                             RaiseEvent ListDown(False)
                         Else
                             mlstSuggestions.Items.Clear()
-                            mlstSuggestions.Items.AddRange(sa)
+                            mlstSuggestions.Items.AddRange(arrMatches)
                             mlstSuggestions.Visible = True
                             ' False when VisibleChanged hid the list again after an Escape.
                             RaiseEvent ListDown(mlstSuggestions.Visible)
@@ -131,13 +131,13 @@ Public Class TextBoxWithAdvAutoComplete
                             If (Not e.KeyCode = Keys.Delete) And (Not e.KeyCode = Keys.Back) Then
                                 'take care of keys that affect text in textbox
                                 If mlstSuggestions.Items(0).ToString.StartsWith(mtxtBox.Text, StringComparison.OrdinalIgnoreCase) Then
-                                    Dim intTemp As Int32 = mtxtBox.SelectionStart
+                                    Dim intSelStart As Int32 = mtxtBox.SelectionStart
                                     ' The remainder of the first match is appended and left
                                     ' selected so the next keystroke overwrites it, e.g. "pro"
                                     ' becomes "project" with "ject" selected.
                                     mtxtBox.Text += Mid(mlstSuggestions.Items(0).ToString, mtxtBox.Text.Length + 1)
-                                    mtxtBox.SelectionStart = intTemp
-                                    mtxtBox.SelectionLength = mtxtBox.Text.Length - intTemp + 1
+                                    mtxtBox.SelectionStart = intSelStart
+                                    mtxtBox.SelectionLength = mtxtBox.Text.Length - intSelStart + 1
                                 End If
                             End If
                             RaiseEvent ListDown(mlstSuggestions.Visible)
@@ -187,7 +187,7 @@ Public Class TextBoxWithAdvAutoComplete
         mlstSuggestions.Hide()
         RaiseEvent ControlValidated(True)
         If Not mlstSuggestions.SelectedItem Is Nothing Then
-            mtxtBox.SelectionStart = mtxtBox.Text.ToString.Length
+            mtxtBox.SelectionStart = mtxtBox.Text.Length
         End If
     End Sub
 
@@ -217,8 +217,8 @@ Public Class TextBoxWithAdvAutoComplete
                 ' A result above zero means a delimiter exists and is not the first character. The
                 ' text is cut back to and including the last comma, dropping the tag the selection
                 ' wrote, e.g. "red,blue" becomes "red,".
-                If mtxtBox.Text.ToString.LastIndexOf(strDelimeter) > 0 Then 'to require that the delimeter is really there but not at position zero
-                    mtxtBox.Text = mtxtBox.Text.ToString.Substring(0, mtxtBox.Text.ToString.LastIndexOf(strDelimeter) + 1)
+                If mtxtBox.Text.LastIndexOf(strDelimeter) > 0 Then 'to require that the delimeter is really there but not at position zero
+                    mtxtBox.Text = mtxtBox.Text.Substring(0, mtxtBox.Text.LastIndexOf(strDelimeter) + 1)
                 End If
                 mtxtBox.SelectionStart = mtxtBox.Text.Length
             End If
@@ -285,7 +285,7 @@ Public Class TextBoxWithAdvAutoComplete
     Private Sub mlstSuggestions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mlstSuggestions.SelectedIndexChanged
         Dim delimIndex As Int32 = -1
         Try
-            delimIndex = Me.mtxtBox.Text.ToString.LastIndexOf(strDelimeter)
+            delimIndex = Me.mtxtBox.Text.LastIndexOf(strDelimeter)
             If delimIndex < 0 Then
                 If Not mlstSuggestions.SelectedItem Is Nothing Then
                     mtxtBox.Text = mlstSuggestions.SelectedItem.ToString
@@ -294,7 +294,7 @@ Public Class TextBoxWithAdvAutoComplete
                 If Not mlstSuggestions.SelectedItem Is Nothing Then
                     ' Only the part after the last delimiter is replaced, and no space is added,
                     ' e.g. "red, bl" with "blue" selected becomes "red,blue".
-                    mtxtBox.Text = mtxtBox.Text.ToString.Substring(0, delimIndex) & strDelimeter & mlstSuggestions.SelectedItem.ToString
+                    mtxtBox.Text = mtxtBox.Text.Substring(0, delimIndex) & strDelimeter & mlstSuggestions.SelectedItem.ToString
                 End If
             End If
 

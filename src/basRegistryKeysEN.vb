@@ -30,7 +30,7 @@ Module basRegistryKeysEN
             ' A failed write is swallowed. The previously stored value stays and the caller is not
             ' told.
             SaveSetting("zenrono", "0x541932171", "AutoSuggest", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -40,7 +40,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "MarkRead", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -64,7 +64,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "HideReminders", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -106,7 +106,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "AutoFileOrgOnReplies", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -132,7 +132,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "UpdateMasterCategoryList", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -156,7 +156,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "SendPrompt", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -166,7 +166,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolChecked, "True", "False")
             SaveSetting("zenrono", "0x541932171", "SaveSendCopy", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
             Return
         End Try
@@ -191,7 +191,7 @@ Module basRegistryKeysEN
         Try
             Dim strSetting As String = IIf(boolHide, "True", "False")
             SaveSetting("zenrono", "0x541932171", "StartUpDoNotShow", strSetting)
-        Catch Exception As Exception
+        Catch ex As Exception
             Err.Clear()
         End Try
 
@@ -215,7 +215,7 @@ Module basRegistryKeysEN
     Sub DataFileVersionSet(intDataFileVersion As Integer)
         Try
             SaveSetting("zenrono", "0x541932171", "DataFileVersion", intDataFileVersion.ToString)
-        Catch Exception As Exception
+        Catch ex As Exception
 
             Err.Clear()
             Return

@@ -30,7 +30,7 @@ Public Class clsAutoUpdate
         If (strAutomaticUpdate = "") And True Then
             setAutomaticUpdate("1")
             setNumDayUpdate(NUM_DAYS)
-            setdate(DateAdd("d", -1 * 30, today))
+            setdate(DateAdd("d", -1 * NUM_DAYS, today))
             setNotNotify("1")
             setVersionNotNotify(strAppVersion)
             strAutomaticUpdate = "1"
@@ -84,20 +84,20 @@ Public Class clsAutoUpdate
                 strVersion = UpdateAvailable()
                 If strVersion <> "NoNetConnection" Then setdate(today)
                 If (strVersion <> "") And (strVersion <> "NoNetConnection") Then
-                    Dim f2 As New frmCheckingUpdatesTimer
-                    f2.frmDownload = frmDownload
+                    Dim frmTimer As New frmCheckingUpdatesTimer
+                    frmTimer.frmDownload = frmDownload
                     If strNotNotify = "1" Then
                         If strVersionNotNotify <> strVersion Then
                             frmDownload.strVersion = strVersion
-                            f2.strCancelConnection = ""
+                            frmTimer.strCancelConnection = ""
                             frmDownload.ShowDialog()
                         End If
                     Else
                         frmDownload.strVersion = strVersion
-                        f2.strCancelConnection = ""
+                        frmTimer.strCancelConnection = ""
                         frmDownload.ShowDialog()
                     End If
-                    f2 = Nothing
+                    frmTimer = Nothing
                 End If
             End If
         End If
@@ -174,8 +174,8 @@ Public Class clsAutoUpdate
 
     Public Function XmlDataGet(ByVal strTag As String) As String
         Dim strBegin As String, strEnd As String
-        Dim lngBegin As Long, intLenBegin As Integer, lngEnd As Long, intCharCount As Integer
-        Dim intValue As Integer, strReturn As String
+        Dim lngBegin As Long, intLenBegin As Integer, lngEnd As Long, intValueStart As Integer
+        Dim intValueLength As Integer
 
         If strXmlData = "" Then
             Return ""
@@ -185,12 +185,11 @@ Public Class clsAutoUpdate
             lngBegin = InStr(strXmlData, strBegin)
             If lngBegin > 0 Then
                 intLenBegin = Len(strBegin)
-                intCharCount = lngBegin + intLenBegin
+                intValueStart = lngBegin + intLenBegin
                 lngEnd = InStr(strXmlData, strEnd)
-                If intCharCount > 0 And lngEnd > 0 Then
-                    intValue = lngEnd - intCharCount
-                    strReturn = Mid(strXmlData, intCharCount, intValue)
-                    Return strReturn
+                If intValueStart > 0 And lngEnd > 0 Then
+                    intValueLength = lngEnd - intValueStart
+                    Return Mid(strXmlData, intValueStart, intValueLength)
                 Else
                     Return ""
                 End If

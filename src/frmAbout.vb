@@ -15,9 +15,9 @@ Public Class frmAbout
     ''' <summary>
     ''' READ_CONTROL plus the six key rights above, giving &amp;H2003F.
     ''' </summary>
-    Private Const KEY_ALL_ACCESS As Integer = &H20000 Or &H1 Or _
-            &H2 Or &H4 Or &H8 Or &H10 Or _
-            &H20
+    Private Const KEY_ALL_ACCESS As Integer = READ_CONTROL Or KEY_QUERY_VALUE Or _
+            KEY_SET_VALUE Or KEY_CREATE_SUB_KEY Or KEY_ENUMERATE_SUB_KEYS Or KEY_NOTIFY Or _
+            KEY_CREATE_LINK
 
 
     Private Const HKEY_LOCAL_MACHINE = &H80000002
