@@ -30,11 +30,11 @@ Public Class DynamicMenuItem
         End Set
     End Property
 
-    Private Sub myButton_Click1(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles myButton.Click
+    Private Sub myButton_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles myButton.Click
         Dim frmSearch As frmSearch
         Dim lngBucketIndex As Integer = -1
         Dim lngRecentSearchIndex As Integer = 0
-        Dim lxExplWrap As clsExplWrap
+        Dim objExplWrap As clsExplWrap
         Dim mapiFolderToSearch As Outlook.MAPIFolder = Nothing
         Dim myExplorer As Outlook.Explorer = Nothing
         Dim strFolderID As String = ""
@@ -63,15 +63,15 @@ Public Class DynamicMenuItem
                                 ' bucket.
                                 If g_OutlookVersion < 14 Then  ' 2007 or below
                                     For lngLoop = 1 To g_colExplWrap.Count
-                                        lxExplWrap = DirectCast(g_colExplWrap.Item(lngLoop), clsExplWrap)
-                                        With lxExplWrap
+                                        objExplWrap = DirectCast(g_colExplWrap.Item(lngLoop), clsExplWrap)
+                                        With objExplWrap
                                             .blnGotoBucketDropdownUpdated = False
                                         End With
                                     Next
                                 End If
                             Catch
                             Finally
-                                lxExplWrap = Nothing
+                                objExplWrap = Nothing
                             End Try
                         Else
                             ' do nothing
@@ -82,7 +82,7 @@ Public Class DynamicMenuItem
                         strFolderID = CStr(g_clsArchiveFolders.DataTable.Rows(lngBucketIndex).Item("strFolderID"))
                         strStoreID = CStr(g_clsArchiveFolders.DataTable.Rows(lngBucketIndex).Item("strStoreID"))
                         Try
-                            mapiFolderToSearch = DirectCast(golApp.GetNamespace("MAPI").GetFolderFromID(strFolderID, strStoreID), Outlook.MAPIFolder)
+                            mapiFolderToSearch = golApp.GetNamespace("MAPI").GetFolderFromID(strFolderID, strStoreID)
                         Catch ex As Exception
                             mapiFolderToSearch = Nothing
                             MsgBox("The Bucket/Folder could not be found." & vbNewLine & vbNewLine _
@@ -99,8 +99,7 @@ Public Class DynamicMenuItem
                     ' active explorer switches to it.
                     If My.Computer.Keyboard.ShiftKeyDown Then
                         Try
-                            Dim ff As Outlook.OlFolderDisplayMode = Outlook.OlFolderDisplayMode.olFolderDisplayNormal
-                            myExplorer = mapiFolderToSearch.GetExplorer(ff)
+                            myExplorer = mapiFolderToSearch.GetExplorer(Outlook.OlFolderDisplayMode.olFolderDisplayNormal)
                             CType(myExplorer, Outlook._Explorer).Activate()
                         Catch olkEx As Exception
                             MsgBox(olkEx.Message)

@@ -176,22 +176,22 @@ Module basRibbon
     Public Function SearchMenus() As String
         Dim dv As DataView = New DataView(g_clsTags.DataTable)
 
-        Dim drtagcount() As DataRow
+        Dim drTags() As DataRow
         Dim intCount As Integer
         Dim strRecentMenus As String = ""
 
         'Get all the entries and cat's and add it to the list
-        drtagcount = g_clsTags.DataTable.Select("", "dtmLastUsed DESC")
-        Dim strTagCount As String = ""
+        drTags = g_clsTags.DataTable.Select("", "dtmLastUsed DESC")
+        Dim strTag As String = ""
 
         ' An empty tag table gives an empty string, so no recent-search buttons are emitted.
-        If drtagcount.Length > 0 Then
+        If drTags.Length > 0 Then
             ' Cap at 8 buttons to match the eight cmdSRecentSearch slots built in
             ' SearchSplitMenus. For example, 12 tags give 8 buttons and 3 tags give 3. IIf
             ' evaluates both branches, which is harmless here because both are plain values.
-            For intCount = 1 To CInt(IIf(drtagcount.Length > 8, 8, drtagcount.Length))
-                strTagCount = System.Security.SecurityElement.Escape(CStr(drtagcount(intCount - 1).Item(0)))
-                strRecentMenus = strRecentMenus & " <button id=""cmdRecentSearch" & intCount.ToString & """ onAction=""cmdRecentSearch_Click"" label=""" & strTagCount & """ tag=""" & strTagCount & """ /> "
+            For intCount = 1 To CInt(IIf(drTags.Length > 8, 8, drTags.Length))
+                strTag = System.Security.SecurityElement.Escape(CStr(drTags(intCount - 1).Item(0)))
+                strRecentMenus = strRecentMenus & " <button id=""cmdRecentSearch" & intCount.ToString & """ onAction=""cmdRecentSearch_Click"" label=""" & strTag & """ tag=""" & strTag & """ /> "
             Next
         End If
 
@@ -298,11 +298,11 @@ Module basRibbon
     ''' getVisible again for the eight recent-search slots. This does nothing until ERibbon_OnLoad
     ''' has set m_ERibbon.
     ''' </summary>
-    Public Sub InvalidateQuickSearchButtons(ByVal strPRefix As String)
+    Public Sub InvalidateQuickSearchButtons(ByVal strPrefix As String)
 
         If Not m_ERibbon Is Nothing Then
             For intCount = 1 To 8
-                m_ERibbon.InvalidateControl(strPRefix & "cmdSRecentSearch" & intCount.ToString)
+                m_ERibbon.InvalidateControl(strPrefix & "cmdSRecentSearch" & intCount.ToString)
             Next
         End If
     End Sub

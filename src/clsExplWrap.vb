@@ -101,9 +101,9 @@ Class clsExplWrap
                 m_ERibbon.Invalidate()
             End If
             ShowToolBar()
-            ' 43 is olMail. Reading Selection(1) throws when nothing is selected, and the Catch
+            ' Reading Selection(1) throws when nothing is selected, and the Catch
             ' below handles that case.
-            If m_objExpl.Selection(1).Class = 43 Then 'Mail.
+            If m_objExpl.Selection(1).Class = Outlook.OlObjectClass.olMail Then 'Mail.
                 ' m_objMail is declared WithEvents, so the Reply and ReplyAll handlers always
                 ' follow the mail item that is currently selected.
                 m_objMail = m_objExpl.Selection(1)
@@ -365,8 +365,7 @@ Class clsExplWrap
             End If
             blnOneClickSuggestionDropdownUpdated = True
         Catch ex As Exception
-            Dim strError As String = ex.Message
-            MsgBox(strError)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -405,8 +404,7 @@ Class clsExplWrap
             Next iMax
             blnRecentSearchBucketDropdownUpdated = True
         Catch ex As Exception
-            Dim strError As String = ex.Message
-            MsgBox(strError)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -474,8 +472,7 @@ Class clsExplWrap
                 blnGotoBucketDropdownUpdated = True
             End If
         Catch ex As Exception
-            Dim strError As String = ex.Message
-            MsgBox(strError)
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -527,19 +524,19 @@ Class clsExplWrap
     Public Function ExplorerMenuPopUpAdd(ByVal cbrMenu As CommandBar, ByVal strCaption As String, Optional ByVal strToolTipText As String = "", Optional ByVal blnBeginGroup As Boolean = False, Optional ByVal lngBefore As Long = -1) As CommandBarControl
         logLineAdd("ExplorerMenuPopUpAdd", 0)
         On Error Resume Next
-        Dim cbrHelp As CommandBarControl
+        Dim cbrPopup As CommandBarControl
 
-        cbrHelp = cbrMenu.Controls(strCaption)
+        cbrPopup = cbrMenu.Controls(strCaption)
 
         If Err.Number <> 0 Then
             Err.Clear()
             With cbrMenu
                 If lngBefore = -1 Then
-                    cbrHelp = .Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
+                    cbrPopup = .Controls.Add(Office.MsoControlType.msoControlPopup, , , , True)
                 Else
-                    cbrHelp = .Controls.Add(Office.MsoControlType.msoControlPopup, , , lngBefore, True)
+                    cbrPopup = .Controls.Add(Office.MsoControlType.msoControlPopup, , , lngBefore, True)
                 End If
-                With cbrHelp
+                With cbrPopup
                     .Caption = strCaption
                     .TooltipText = strToolTipText
                     .BeginGroup = blnBeginGroup
@@ -547,9 +544,9 @@ Class clsExplWrap
                 End With
             End With
         End If
-        cbrHelp.Visible = True
-        ExplorerMenuPopUpAdd = cbrHelp
-        cbrHelp = Nothing
+        cbrPopup.Visible = True
+        ExplorerMenuPopUpAdd = cbrPopup
+        cbrPopup = Nothing
     End Function
 
     Public Sub SetToolbarUserSettings()
@@ -736,7 +733,7 @@ Class clsExplWrap
             Try
                 ' In the Outbox both buttons are disabled and the Sub exits right away. That exit
                 ' also skips the stale-dropdown rebuild at the end.
-                If golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox).EntryID.ToString.ToString.Equals(m_objExpl.CurrentFolder.EntryID.ToString) Then
+                If golApp.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderOutbox).EntryID.ToString.Equals(m_objExpl.CurrentFolder.EntryID.ToString) Then
                     gcmdEmailTags.Enabled = False
                     gcmdEmailTagOneClick.Enabled = False
                     Exit Sub
@@ -833,12 +830,12 @@ Class clsExplWrap
             ' Without a license the reply is created with no original-message property.
             If Not LicenseCheck() Then Exit Sub
 
-            Dim myNewObject As Outlook.MailItem
-            myNewObject = Response
+            Dim objReply As Outlook.MailItem
+            objReply = Response
             ' Response is MailItem.
             ' Add O_ID:= & entryid;O_STORE:= & storeid.
-            SetUserProperty(myNewObject, "ETFileOriginalReplies", "O_ID:=" & m_objMail.EntryID & ";O_STORE:=" & m_objMail.Parent.StoreID, False)
-            Response = myNewObject
+            SetUserProperty(objReply, "ETFileOriginalReplies", "O_ID:=" & m_objMail.EntryID & ";O_STORE:=" & m_objMail.Parent.StoreID, False)
+            Response = objReply
         Catch ex As Exception
             MsgBox(ex.Message, vbInformation, g_AppTitle)
         End Try
@@ -848,12 +845,12 @@ Class clsExplWrap
         Try
             If Not LicenseCheck() Then Exit Sub
 
-            Dim myNewObject As Outlook.MailItem
-            myNewObject = Response
+            Dim objReply As Outlook.MailItem
+            objReply = Response
             ' Response is MailItem.
             ' Add O_ID:= & entryid;O_STORE:= & storeid.
-            SetUserProperty(myNewObject, "ETFileOriginalReplies", "O_ID:=" & m_objMail.EntryID & ";O_STORE:=" & m_objMail.Parent.StoreID, False)
-            Response = myNewObject
+            SetUserProperty(objReply, "ETFileOriginalReplies", "O_ID:=" & m_objMail.EntryID & ";O_STORE:=" & m_objMail.Parent.StoreID, False)
+            Response = objReply
         Catch ex As Exception
             MsgBox(ex.Message, vbInformation, g_AppTitle)
         End Try

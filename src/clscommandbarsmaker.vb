@@ -97,8 +97,7 @@ Public Class clsCommandBarsMaker
         Catch ex As Exception
         End Try
 
-        Dim typVar As Object = MsoControlType.msoControlButton
-        MenuItem = TryCast(Bar.Controls.Add(typVar, , , , True), CommandBarButton)
+        MenuItem = TryCast(Bar.Controls.Add(MsoControlType.msoControlButton, , , , True), CommandBarButton)
 
         If Not MenuItem Is Nothing Then
             With MenuItem
@@ -139,8 +138,7 @@ Public Class clsCommandBarsMaker
         Catch ex As Exception
         End Try
 
-        Dim typVar As Object = MsoControlType.msoControlComboBox
-        MenuItem = TryCast(Bar.Controls.Add(typVar, , , , True), CommandBarComboBox)
+        MenuItem = TryCast(Bar.Controls.Add(MsoControlType.msoControlComboBox, , , , True), CommandBarComboBox)
 
         If Not MenuItem Is Nothing Then
             With MenuItem

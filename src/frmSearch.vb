@@ -38,7 +38,7 @@ Public Class frmSearch
                 strNewCleanTags = ""
                 For i = 0 To strTags.Length - 1
 
-                    strTag = strTags(i).ToString.Trim()
+                    strTag = strTags(i).Trim()
                     If Not strTag.Equals("") Then
 
                         '-- Join Categories to string (avoiding leading comma), but don't want tags with no value
@@ -173,8 +173,8 @@ Public Class frmSearch
                                     ' can add several tags at once.
                                     lnk.Links.Add(0, Len(lnk.Text), strNewItem)
                                 Else
-                                    lnk.Text = aryCategories(j).ToString.Trim()
-                                    lnk.Links.Add(0, Len(lnk.Text), aryCategories(j).ToString.Trim())
+                                    lnk.Text = aryCategories(j).Trim()
+                                    lnk.Links.Add(0, Len(lnk.Text), aryCategories(j).Trim())
                                 End If
 
                                 Me.pnlRecentlyUsed.Controls.Add(lnk)
@@ -228,7 +228,7 @@ Public Class frmSearch
         Try
 
             strNewTags = e.Link.LinkData
-            aryUsedTags = Split(Me.txtTag1.Text.ToString(), strDelimeter)
+            aryUsedTags = Split(Me.txtTag1.Text, strDelimeter)
 
             If strNewTags.Contains(strDelimeter) Then
 
@@ -240,10 +240,10 @@ Public Class frmSearch
                     ' against the box text split on commas, with no trimming.
                     If Array.IndexOf(aryUsedTags, strNewTag) < 0 Then
                         '-- item is not being used
-                        Me.txtTag1.Text = IIf(Me.txtTag1.Text.Trim.Equals(""), strNewTag, IIf(Me.txtTag1.Text.ToString.EndsWith(strDelimeter), Me.txtTag1.Text.Trim() & strNewTag, Me.txtTag1.Text.Trim() & strDelimeter & strNewTag))
+                        Me.txtTag1.Text = IIf(Me.txtTag1.Text.Trim.Equals(""), strNewTag, IIf(Me.txtTag1.Text.EndsWith(strDelimeter), Me.txtTag1.Text.Trim() & strNewTag, Me.txtTag1.Text.Trim() & strDelimeter & strNewTag))
                         ' The box is split again after each append, so later tags from the same
                         ' key are checked against tags just added.
-                        aryUsedTags = Split(Me.txtTag1.Text.ToString(), strDelimeter)
+                        aryUsedTags = Split(Me.txtTag1.Text, strDelimeter)
                     End If
 
                 Next
@@ -251,7 +251,7 @@ Public Class frmSearch
 
                 If Array.IndexOf(aryUsedTags, strNewTags) < 0 Then
                     '-- item is not being used
-                    Me.txtTag1.Text = IIf(Me.txtTag1.Text.Trim.Equals(""), strNewTags, IIf(Me.txtTag1.Text.ToString.EndsWith(strDelimeter), Me.txtTag1.Text.Trim() & strNewTags, Me.txtTag1.Text.Trim() & strDelimeter & strNewTags))
+                    Me.txtTag1.Text = IIf(Me.txtTag1.Text.Trim.Equals(""), strNewTags, IIf(Me.txtTag1.Text.EndsWith(strDelimeter), Me.txtTag1.Text.Trim() & strNewTags, Me.txtTag1.Text.Trim() & strDelimeter & strNewTags))
                 End If
 
             End If
@@ -273,7 +273,7 @@ Public Class frmSearch
     Public Sub Search(ByVal strIn As String)
 
         Dim strSearch As String = ""
-        Dim strFolderNo As String = ""
+        Dim strStoreID As String = ""
         Dim strFolderID As String = ""
 
         Try
@@ -300,11 +300,11 @@ Public Class frmSearch
                     Else
 
                         ' If FolderIDGet returns False, no search runs and the dialog stays open.
-                        If FolderIDGet(strFolderID, strFolderNo, True, Me.cboFolder) Then
+                        If FolderIDGet(strFolderID, strStoreID, True, Me.cboFolder) Then
                             'at this point we are ready to call the Outlook search method
                             'only if a folder was selected.
 
-                            golApp.ActiveExplorer.CurrentFolder = golApp.Session.GetFolderFromID(strFolderID, strFolderNo)
+                            golApp.ActiveExplorer.CurrentFolder = golApp.Session.GetFolderFromID(strFolderID, strStoreID)
                             ' Only when g_OutlookVersion is above 14, pending window messages are
                             ' run after switching the folder and before the search on that folder
                             ' starts.

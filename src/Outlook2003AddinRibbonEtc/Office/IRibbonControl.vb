@@ -3,7 +3,7 @@ Namespace Outlook2003AddinRibbonEtc.Office
     ''' The GUID and DispIds must stay as given. COM matches this interface to the host's by GUID,
     ''' and late-bound calls find Id, Context and Tag by these DispIds.
     ''' </summary>
-    <System.Runtime.InteropServices.ComImport(), System.Runtime.InteropServices.TypeLibTypeAttribute(CShort(4160)), System.Runtime.InteropServices.GuidAttribute("000C0395-0000-0000-C000-000000000046")> _
+    <System.Runtime.InteropServices.ComImport(), System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable Or System.Runtime.InteropServices.TypeLibTypeFlags.FDual), System.Runtime.InteropServices.GuidAttribute("000C0395-0000-0000-C000-000000000046")> _
     Public Interface IRibbonControl
         <System.Runtime.InteropServices.DispIdAttribute(1)> _
         ReadOnly Property Id() As <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.BStr)> String
@@ -17,7 +17,7 @@ Namespace Outlook2003AddinRibbonEtc.Office
     ''' The host calls GetCustomUI through this GUID and DispId with a ribbon ID, and takes a BStr
     ''' string back.
     ''' </summary>
-    <System.Runtime.InteropServices.ComImport(), System.Runtime.InteropServices.TypeLibTypeAttribute(CShort(4160)), System.Runtime.InteropServices.GuidAttribute("000C0396-0000-0000-C000-000000000046")> _
+    <System.Runtime.InteropServices.ComImport(), System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable Or System.Runtime.InteropServices.TypeLibTypeFlags.FDual), System.Runtime.InteropServices.GuidAttribute("000C0396-0000-0000-C000-000000000046")> _
     Public Interface IRibbonExtensibility
         ' Methods
         <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall), System.Runtime.InteropServices.DispIdAttribute(1)> _
